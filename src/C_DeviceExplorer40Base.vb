@@ -14,6 +14,15 @@ Partial Public Class C_DeviceExplorer40Base
 
     Protected RegisterStatusStrip() As C_DescriptionRegister
 
+    ' Slots of the explorer table, the same as E_MT of the base explorer.
+    Protected Enum E_MD
+        JOBOP = 1
+        CONTROL = 2
+        STATUS = 3
+        MTPA_ = 4
+        ERRCODE = 7
+    End Enum
+
     Protected Overrides Sub VariablesDefines()
 
         ' Three entries, indices 0 to 2; the status display methods index them directly, so these

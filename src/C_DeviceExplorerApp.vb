@@ -29,6 +29,7 @@ Partial Public Class C_DeviceExplorerApp
         PageClassicAdd(New PageCanEvtezaMapping)
         PageClassicAdd(New PageJobControlGeneral)
         PageClassicAdd(New PageJobControlEditor)
+        PageClassicAdd(New PageListNd50RingBuffer)
         ' Kept in a field for BackgroundTick and linked to ScopeScreen, so the page and the scope
         ' screen tick together.
         PageScopeSignal = New PageScopeSignal

@@ -99,6 +99,11 @@ Partial Public Class C_PageBase
     Public Overridable Sub VariablesInvalid()
     End Sub
 
+    ' Pages fill their own table; the base page maps no register.
+    Protected Overridable Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping() {}
+    End Sub
+
     Public Overridable Sub PageInit(ByRef NewExplorer As C_DeviceExplorerDeviceBase, ByRef NewDictionary As C_DictionaryApp, ByRef NewMap As C_NbMap)
 
         Explorer = NewExplorer

@@ -82,6 +82,9 @@ Public Class C_RegisterTypes
         POSGEAR32 = 33
         ''' <summary>password, e.g. "****"</summary>
         PASSWORD = 34
+
+        ''' <summary>hexadecimal text of the low 12 bits, e.g. "453"; used as a bit count</summary>
+        HEX12 = 12
     End Enum
     ''' <summary>Reference to the Dictoinary</summary>
     Protected Dic As C_DictionaryBase

@@ -1,7 +1,7 @@
 Public Class DialogRegisterPassword
     Inherits C_DialogRegisterValueBase
 
-    Public Sub PreSelect()
+    Public Overloads Sub PreSelect()
         Me.BN_Accept.Enabled = True
         Me.BN_Cancel.Enabled = True
     End Sub

@@ -85,6 +85,38 @@ Public Class PageCanEvtezaMapping
         Var.PdoxByte(7) = 0
     End Sub
 
+    ''' <summary>
+    ''' The checked radio button chooses the PDO set (R1, R2, T1, T2) whose id and byte registers
+    ''' are mapped; PdoMappingState is mapped only where the database has it.
+    ''' </summary>
+    Protected Overrides Sub VariablesDefines()
+        Dim PdoSet As String = "R1"
+        If RB_Receive2.Checked Then
+            PdoSet = "R2"
+        ElseIf RB_Transmit1.Checked Then
+            PdoSet = "T1"
+        ElseIf RB_Transmit2.Checked Then
+            PdoSet = "T2"
+        End If
+        bRegisterAvailable = Dic.NameIsInDataBase("PdoMappingState", False)
+
+        Dim Table As New List(Of C_NovobusMapping)
+        Table.Add(New C_NovobusMapping("ExtModuleType", E_MT.ExtModuleType))
+        Table.Add(New C_NovobusMapping("ParamControl", E_MT.ParamControl))
+        Table.Add(New C_NovobusMapping("CanPdo" & PdoSet & "Id", E_MT.CanPdoxId))
+        For Index As Integer = 0 To 7
+            Table.Add(New C_NovobusMapping("Pdo" & PdoSet & "Byte_" & Index, E_MT.PdoxByte_0 + Index))
+        Next
+        If bRegisterAvailable Then
+            Table.Add(New C_NovobusMapping("PdoMappingState", E_MT.PdoMappingState))
+        End If
+        LocalMappingTable = Table.ToArray()
+    End Sub
+
+    Private Sub UpdateMappingChanged()
+        VariablesDefines()
+    End Sub
+
     Public Overrides Sub PageInit(ByRef NewExplorer As C_DeviceExplorerDeviceBase, ByRef NewDictionary As C_DictionaryApp, ByRef NewMap As C_NbMap)
         MyBase.PageInit(NewExplorer, NewDictionary, NewMap)
 

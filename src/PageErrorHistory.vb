@@ -50,6 +50,16 @@ Public Class PageErrorHistory
 
     End Sub
 
+    Protected Sub VariablesDefinesBg()
+        MappingTableBg = New C_NovobusMapping() { _
+            New C_NovobusMapping("NumberRequest", E_MTBG.NumberRequest), _
+            New C_NovobusMapping("NumberReturn", E_MTBG.NumberReturn), _
+            New C_NovobusMapping("ErrorCode", E_MTBG.ErrorCode), _
+            New C_NovobusMapping("ErrorHour", E_MTBG.ErrorHour), _
+            New C_NovobusMapping("Info0", E_MTBG.Info0), _
+            New C_NovobusMapping("Info1", E_MTBG.Info1)}
+    End Sub
+
     Protected Sub VariablesUpdateBg()
         VarBg.NumberRequest = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_BG, E_MTBG.NumberRequest), C_RegisterTypes.E_DataType.UNSIGNED16)
         VarBg.NumberReturn = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_BG, E_MTBG.NumberReturn), C_RegisterTypes.E_DataType.UNSIGNED16)

@@ -80,7 +80,7 @@ Public Class PageMonitorEditableV3
     End Sub
 
     Protected Overrides Sub StoreRegister(ByRef Row As RowData_t)
-        Dim Option1 As C_OptionListItem
+        Dim Option1 As C_OptionItem
         Option1 = Options.GetItem(Row.Index.ToString, "")
         Option1.SetText(Row.RowDesc.NameOfRegister)
         Options.Write()

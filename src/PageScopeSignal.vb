@@ -167,6 +167,45 @@ Public Class PageScopeSignal
         VisibleAtSoftwareVersion = 46
     End Sub   'Init
 
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping() {New C_NovobusMapping("ScopeStatus", E_MT.ScopeStatus)}
+    End Sub
+
+    ''' <summary>
+    ''' Maps SCOPE_CFG (slot = E_ST value; the signal flags only where the database has them) and
+    ''' SCOPE_DATA (the 128 sample longs from ScopeData on, then ScopePtr on slot 129).
+    ''' </summary>
+    Private Sub VariablesScopeDefines()
+        IsSignalFlagsAvailable = Dic.NameIsInDataBase("ScopeSignalFlags0", False)
+        Dim LastSlot As E_ST = E_ST.ScopeTriggerBits
+        If IsSignalFlagsAvailable Then
+            LastSlot = E_ST.ScopeSignalFlags4
+        End If
+        ScopeMappingTable = New C_NovobusMapping(LastSlot - 1) {}
+        For Slot As E_ST = E_ST.ScopeStatus To LastSlot
+            ScopeMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString(), Slot)
+        Next
+
+        Map.SubIndexAllocate(C_NbMap.E_MI.SCOPE_CFG, ScopeMappingTable.Length)
+        For Each Entry As C_NovobusMapping In ScopeMappingTable
+            ScopeMapRegister(C_NbMap.E_MI.SCOPE_CFG, Entry.MappingNumber, Entry.Registername, 0)
+        Next
+        Map.SubIndexAllocate(C_NbMap.E_MI.SCOPE_DATA, ScopeRecordLength + 1)
+        For k As Integer = 1 To ScopeRecordLength
+            ScopeMapRegister(C_NbMap.E_MI.SCOPE_DATA, k, "ScopeData", k - 1)
+        Next
+        ScopeMapRegister(C_NbMap.E_MI.SCOPE_DATA, ScopeRecordLength + 1, "ScopePtr", 0)
+    End Sub
+
+    ' A name the database lacks maps LanrivelType, as C_PageBase.PageActive does.
+    Private Sub ScopeMapRegister(ByVal mi As C_NbMap.E_MI, ByVal si As Integer, ByVal Name As String, ByVal Offset As Integer)
+        Dim Register As C_DescriptionRegister = Dic.RegisterByName(Name, 0, False)
+        If Not Register.IsValid() Then
+            Register = Dic.RegisterByName("LanrivelType", 0, False)
+        End If
+        Map.setObj(mi, si, Register.GetAddress() + Offset, Register.GetByteSize())
+    End Sub
+
     Public Overrides Sub FitToRegisterList()
         VariablesScopeDefines()
     End Sub

@@ -158,6 +158,22 @@ Partial Public Class PageStat
         VisibleAtSoftwareVersion = 100
     End Sub
 
+    ''' <summary>
+    ''' Creates the plot bitmap between the register button and the progress bar and shows it as
+    ''' the page's background; a repeated call replaces the old bitmap and pen.
+    ''' </summary>
+    Protected Sub DrawInit()
+        Dim OldBitmap As Drawing.Bitmap = BitmapGraph
+        BitmapGraph = New Drawing.Bitmap(Math.Max(1, Width), Math.Max(1, Height))
+        BackgroundImage = BitmapGraph
+        If OldBitmap IsNot Nothing Then OldBitmap.Dispose()
+        If GridPen IsNot Nothing Then GridPen.Dispose()
+        GridPen = New Drawing.Pen(Drawing.Color.LightGray)
+        Origin = New Drawing.Point(Border, PB_Timer.Top - Border)
+        ScaleX10Percent = (Width - 2 * Border) / 10
+        ScaleY5Percent = (PB_Timer.Top - BN_Register.Bottom - 2 * Border) / 20
+    End Sub
+
     Protected Overrides Sub PageConfigure()
         ' This makes 20 counters (0 to 19). VariablesUpdate, VariablesInvalid and DrawGraph loop
         ' over Counter.Length, so it must run before them.
