@@ -47,7 +47,7 @@ Partial Class FormMain
         Me.MS_Main.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TsmFile, Me.TsmDevice, Me.TsmHelp})
         Me.MS_Main.Location = New System.Drawing.Point(0, 0)
         Me.MS_Main.Name = "MS_Main"
-        Me.MS_Main.Size = New System.Drawing.Size(620, 24)
+        Me.MS_Main.Size = New System.Drawing.Size(1000, 24)
         Me.MS_Main.TabIndex = 0
         '
         'TsmFile
@@ -111,9 +111,9 @@ Partial Class FormMain
         'SS_Connection
         '
         Me.SS_Connection.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TsslConnection})
-        Me.SS_Connection.Location = New System.Drawing.Point(0, 574)
+        Me.SS_Connection.Location = New System.Drawing.Point(0, 528)
         Me.SS_Connection.Name = "SS_Connection"
-        Me.SS_Connection.Size = New System.Drawing.Size(620, 22)
+        Me.SS_Connection.Size = New System.Drawing.Size(1000, 22)
         Me.SS_Connection.TabIndex = 1
         '
         'TsslConnection
@@ -125,7 +125,7 @@ Partial Class FormMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(620, 596)
+        Me.ClientSize = New System.Drawing.Size(1000, 550)
         Me.Controls.Add(Me.SS_Connection)
         Me.Controls.Add(Me.MS_Main)
         Me.MainMenuStrip = Me.MS_Main
