@@ -1,0 +1,30 @@
+''' <summary>
+''' The start: the main form joins dictionary, map, connection and explorer, and its cycle runs
+''' with or without a server.
+''' </summary>
+Public Class MainFormTests
+
+    <Fact>
+    Public Sub WithoutServerTheFormWiresThePartsAndATickStaysInvalid()
+        ' No server listens on this port, and the server start finds no program.
+        DriveSession.WriteOptions(12599, "standard", "NoSuchServer")
+        Using Form As New FormMain()
+            Assert.Same(Form.Dic, Form.Map.dic)
+            Assert.False(Form.Map.IsOpen())
+            Assert.Equal(12599, Form.Conn.TcpPort)
+            ' Every page the explorer created hangs in its tree.
+            Dim Pages As List(Of C_PageBase) = DriveSession.PagesOf(Form.Explorer)
+            Assert.True(Pages.Count >= 20)
+            For Each Page As C_PageBase In Pages
+                Assert.Same(Form.Explorer.TC_PageTree, Page.TreeNode.TreeView)
+            Next
+
+            Form.CycleTick()
+            Assert.False(Form.Map.IsDataValid(C_NbMap.E_MI.EXPLORER_RT))
+            Assert.Equal("---", Form.Explorer.TssErrorCode.Text)
+            Assert.Equal("no server", Form.TsslConnection.Text)
+            Assert.Contains("No NbServer answered", Form.Explorer.TB_Message.Text)
+        End Using
+    End Sub
+
+End Class
