@@ -15,4 +15,22 @@ Public Class ConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ControlStripResetAndStopReachTheDrive()
+        Using S As New DriveSession()
+            Dim Control As Integer = S.Reg("Control")
+            Dim Bit0 As ToolStripItem = S.Form.Explorer.TsDeviceControl.Items.Cast(Of ToolStripItem)() _
+                .First(Function(Item) Item.ToolTipText = "register Control bit 0 inverter disable")
+            ' Bit 0 on: a click clears it and every other bit but 4 and 7.
+            ' A tick that finds the replies still out clears the explorer's copy; click on a valid one.
+            S.WaitFor(Function() S.Form.Explorer.DeviceControlGet() = &H81)
+            Bit0.PerformClick()
+            S.WaitFor(Function() S.Drive.Value(Control) = &H80)
+            S.Form.TsmDeviceStop.PerformClick()
+            S.WaitFor(Function() S.Drive.Value(Control) = &H81)
+            S.Form.Explorer.TsbReset.PerformClick()
+            S.WaitFor(Function() S.Drive.ResetCount = 1)
+        End Using
+    End Sub
+
 End Class
