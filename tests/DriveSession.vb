@@ -11,9 +11,9 @@ Friend Class DriveSession
     ''' <summary>
     ''' The dictionary reads its options from the program folder; the runner starts there.
     ''' </summary>
-    Public Shared Sub WriteOptions(ByVal Port As Integer, ByVal Level As String, ByVal Server As String)
+    Public Shared Sub WriteOptions(ByVal Port As Integer, ByVal Level As String, ByVal Server As String, ByVal ParamArray More() As String)
         File.WriteAllLines(Path.Combine(Application.StartupPath, "options.txt"), _
-            {"TcpPort=" & Port, "Level=" & Level, "NbServer=" & Server, "RefreshTime=50"})
+            {"TcpPort=" & Port, "Level=" & Level, "NbServer=" & Server, "RefreshTime=50"}.Concat(More))
     End Sub
 
     Public Shared Function PagesOf(ByVal Explorer As C_DeviceExplorerDeviceBase) As List(Of C_PageBase)
@@ -30,11 +30,11 @@ Friend Class DriveSession
     ''' The stand-in takes a free port; the program's own server start is pointed at a program that
     ''' does nothing, since the server already runs.
     ''' </summary>
-    Public Sub New(Optional ByVal Level As String = "expert")
+    Public Sub New(Optional ByVal Level As String = "expert", Optional ByVal DatabaseDir As String = "")
         Dim Folder As String = Application.StartupPath
         Drive = New NbServer.DriveServer(0, Path.Combine(Folder, "drive.txt"), Path.Combine(Folder, "usr", "401", "RegUB0000.csv"))
         Drive.Start()
-        WriteOptions(Drive.Port, Level, "/bin/true")
+        WriteOptions(Drive.Port, Level, "/bin/true", "DatabaseDir=" & DatabaseDir)
         Form = New FormMain()
         Form.Show()
         WaitFor(Function() Form.Dic.IsRightDeviceConnected() AndAlso Form.Dic.IsDatabaseEqualDevice() _
