@@ -182,6 +182,7 @@ Public Class FormMain
 
     Private Sub FormMain_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         TimerCycle.Stop()
+        Conn.Write(Dic.Options)
         Dic.Options.Write()
         ServerOptions.KeyCopyFromRegistry()
         Map.close()
