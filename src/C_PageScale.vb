@@ -18,6 +18,9 @@ Public Class C_PageScale
 
     'member variables
     Protected SiUnitMainIndex As Int32
+    ' Names the quantity of the registers <Q>ScaleUnit and <Q>Scale: Position, Speed, Ramp or
+    ' Current. Each page sets it in its VariablesDefines, which runs inside PageInit.
+    Protected ScaleQuantity As String
 
     '----------------------------------------------------------------
     'local variables
@@ -52,6 +55,16 @@ Public Class C_PageScale
     '----------------------------------------------------------------
     'overridables
     '----------------------------------------------------------------
+
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping() { _
+            New C_NovobusMapping(ScaleQuantity & "ScaleUnit", E_MT.SI_XScaleUnit), _
+            New C_NovobusMapping(ScaleQuantity & "Scale", E_MT.SI_XScale), _
+            New C_NovobusMapping("FeedbackInformation", E_MT.SI_FeedbackInformation), _
+            New C_NovobusMapping("GearFactor", E_MT.SI_GearFactor), _
+            New C_NovobusMapping("BallScrewPitch", E_MT.SI_BallScrewPitch), _
+            New C_NovobusMapping("RatedCurrent", E_MT.SI_RatedCurrent)}
+    End Sub
 
     Public Overrides Sub VariablesUpdate()
         Var.XScaleUnit = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, E_MT.SI_XScaleUnit), C_RegisterTypes.E_DataType.UNSIGNED16)

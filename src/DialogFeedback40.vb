@@ -139,7 +139,10 @@ Public Class DialogFeedback40
         Return True
     End Function
 
-    Private Sub DGV_List_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_List.CellClick
+    ''' <summary>
+    ''' Also on SelectionChanged: under Mono a click raises CellClick before it selects the row.
+    ''' </summary>
+    Private Sub DGV_List_CellContentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DGV_List.CellClick, DGV_List.SelectionChanged
         ValueChanged()
     End Sub
 End Class

@@ -16,6 +16,16 @@ Public Class PageGeneralScalingGearFactor
     Dim GearRotation As Integer
     Dim Var As Variable_s
 
+    ''' <summary>
+    ''' Maps each E_MT member to the register named as the member without SI_, slot = member value.
+    ''' </summary>
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.SI_FeedbackInformation - 1) {}
+        For Slot As E_MT = E_MT.SI_GearFactor To E_MT.SI_FeedbackInformation
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString().Substring(3), Slot)
+        Next
+    End Sub
+
     Public Overrides Sub VariablesUpdate()
         Var.GearFactor = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 1), C_RegisterTypes.E_DataType.HEX32)
         Var.BallScrewPitch = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 2), C_RegisterTypes.E_DataType.FLOAT32PKD)

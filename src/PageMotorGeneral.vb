@@ -116,6 +116,20 @@ Public Class PageMotorGeneral
     End Sub
 
     ''' <summary>
+    ''' Maps each E_MT member to the register named as the member without SI_, slot = member value.
+    ''' </summary>
+    Protected Overrides Sub VariablesDefines()
+        Dim Name As String
+        LocalMappingTable = New C_NovobusMapping(E_MT.SI_PositionInitMask - 1) {}
+        For Slot As E_MT = E_MT.SI_FeedbackInformation To E_MT.SI_PositionInitMask
+            Name = Slot.ToString().Substring(3)
+            ' SI_ExModuleType maps the register ExtModuleType, the same one as on the information page.
+            If Slot = E_MT.SI_ExModuleType Then Name = "ExtModuleType"
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Name, Slot)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Also copies the feedback fields into FeedbackParameter, which DisplayUpdate compares with
     ''' the database entry.
     ''' </summary>

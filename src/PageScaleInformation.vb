@@ -11,6 +11,17 @@ Public Class PageScaleInformation
     Private RegDcbVoltage As C_DescriptionRegister
 
     ''' <summary>
+    ''' Maps each E_MT member to the register named as the member without SI_, slot = member value.
+    ''' </summary>
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.SI_RatedCurrent - 1) {}
+        For Slot As E_MT = E_MT.SI_FeedbackInformation To E_MT.SI_RatedCurrent
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString().Substring(3), Slot)
+        Next
+        RegDcbVoltage = Dic.RegisterByName("DcBusVoltage")
+    End Sub
+
+    ''' <summary>
     ''' Reads every field in one pass. DisplayUpdate uses them only when its data is valid.
     ''' </summary>
     Public Overrides Sub VariablesUpdate()

@@ -1,6 +1,12 @@
 Public Class PageScalePosition
     Inherits C_PageScale
 
+    Protected Overrides Sub VariablesDefines()
+        ScaleQuantity = "Position"
+        SiUnitMainIndex = 1
+        MyBase.VariablesDefines()
+    End Sub
+
     Public Overrides Sub PageInit(ByRef NewExplorer As C_DeviceExplorerDeviceBase, ByRef NewDictionary As C_DictionaryApp, ByRef NewMap As C_NbMap)
         MyBase.PageInit(NewExplorer, NewDictionary, NewMap)
         PageContentsId = C_PageBase.E_PageContents.ScalingPosition

@@ -12,6 +12,12 @@ Public Class PageScaleRamp
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 
     End Sub
+    Protected Overrides Sub VariablesDefines()
+        ScaleQuantity = "Ramp"
+        SiUnitMainIndex = 3
+        MyBase.VariablesDefines()
+    End Sub
+
     Overloads Overrides Sub PageInit(ByRef NewExplorer As C_DeviceExplorerDeviceBase, ByRef NewDictionary As C_DictionaryApp, ByRef NewMap As C_NbMap)
         MyBase.PageInit(NewExplorer, NewDictionary, NewMap)
         ' This is set after the base call, so this id is the one in place once PageInit returns.

@@ -12,6 +12,12 @@ Public Class PageScaleSpeed
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 
     End Sub
+    Protected Overrides Sub VariablesDefines()
+        ScaleQuantity = "Speed"
+        SiUnitMainIndex = 2
+        MyBase.VariablesDefines()
+    End Sub
+
     Overloads Overrides Sub PageInit(ByRef NewExplorer As C_DeviceExplorerDeviceBase, ByRef NewDictionary As C_DictionaryApp, ByRef NewMap As C_NbMap)
         MyBase.PageInit(NewExplorer, NewDictionary, NewMap)
         Me.PageContentsId = C_PageBase.E_PageContents.ScalingSpeed

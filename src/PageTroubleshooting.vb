@@ -33,6 +33,17 @@ Public Class PageTroubleshooting
 
     End Sub
 
+    ''' <summary>
+    ''' Maps each E_MT member to the register named as the member without SI_, slot = member value.
+    ''' </summary>
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.SI_ErrorInfo0 - 1) {}
+        For Slot As E_MT = E_MT.SI_DcBusVoltage To E_MT.SI_ErrorInfo0
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString().Substring(3), Slot)
+        Next
+        RegDcbVoltage = Dic.RegisterByName("DcBusVoltage")
+    End Sub
+
     Public Overrides Sub VariablesUpdate()
         ' Each value is decoded with the data type of its register.
         Var.DcBusVoltage = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, E_MT.SI_DcBusVoltage), C_RegisterTypes.E_DataType.UNSIGNED8)
@@ -99,15 +110,16 @@ Public Class PageTroubleshooting
                 PB_FeedbackNotReady.Image = My.Resources.ResultOk
             End If
 
-            LB_DcbValue.Text = Dic.Types.IncrementsToString(Var.DcBusVoltage, RegDcbVoltage.GetUsrDataType, False, RegDcbVoltage.GetUsrUnitScale) & " " & RegDcbVoltage.GetUsrUnitName
+            LB_DcbValue.Text = Dic.Types.IncrementsToString(Var.DcBusVoltage, RegDcbVoltage.GetUsrDataType, False, RegDcbVoltage.GetUsrUnitScale)
 
             ' Text that fails to parse counts as 0, so the DC link voltage is then flagged as too
-            ' low.
+            ' low. The unit is appended after the parse.
             Try
                 dDcBusVoltage = Double.Parse(LB_DcbValue.Text)
             Catch ex As Exception
                 dDcBusVoltage = 0
             End Try
+            LB_DcbValue.Text = LB_DcbValue.Text & " " & RegDcbVoltage.GetUsrUnitName
 
             ' The limit is compared with the displayed value after user-unit scaling, not with the
             ' raw increments in Var.DcBusVoltage.

@@ -53,6 +53,8 @@ Public Class DriveServer
     Private ReadOnly Clients As New List(Of Socket)
     Private ConnectionCount As Integer
     Private ReadOnly Clock As Stopwatch = Stopwatch.StartNew()
+    ' When the statistics last restarted: a new RegIndexQuery starts the Timer at 0 again.
+    Private StatStart As Double
 
     ' The store: registers and XRAM by address, all 0 at first.
     Private ReadOnly Store As New Object
@@ -331,7 +333,7 @@ Public Class DriveServer
     Private Function Live(ByVal Address As Integer, ByVal T As Double) As Long
         If Address < 0 Then Return 0
         Address = Address And &HFFFF
-        If Address = A("Timer") Then Return CLng(Math.Floor(T)) Mod 31
+        If Address = A("Timer") Then Return CLng(Math.Floor(T - StatStart)) Mod 31
         Dim W As Double() = Nothing
         If Waves.TryGetValue(Address, W) Then
             Dim V As Double
@@ -393,6 +395,7 @@ Public Class DriveServer
             SetName("Info1", Entry(3))
         ElseIf Address = A("RegIndexQuery") Then
             SetName("RegIndexShow", NewValue)
+            StatStart = Seconds()
         ElseIf Address = A("ParamControl") Then
             ParamCommands.Add(NewValue)
             Select Case NewValue
@@ -434,13 +437,14 @@ Public Class DriveServer
         Dim Mode As Long = GetName("ActualOperationMode")
         If (Mode = 3 Or Mode = 4) And (GetName("Control") And &H81) = 0 And (GetName("Status") And 1) = 0 And A("Status") >= 0 Then
             SetName("Status", GetName("Status") Or 1)
-            If Mode = 3 Then SetName("McAngleOffset", (GetName("McAngleOffset") + &H1000) And &HFFFF)
+            If Mode = 3 Then SetName("McAngleOffset", (GetName("McAngleOffset") + &H400) And &HFFF)
         End If
     End Sub
 
-    ' Scope: 128 entries of the four channel registers ScopeSignal1..4 (address in bits 0-9, the
-    ' byte to take in bits 14-15), channel 1 in byte 3 .. channel 4 in byte 0, one entry every
-    ' ScopeTimer x 102.4 us; ScopePtr points at the newest entry.
+    ' Scope: 128 entries of the four channel registers ScopeSignal1..4 (address in bits 0-9, in
+    ' bits 14-15 the byte to take counted from the register's top byte, as the page packs a gain),
+    ' channel 1 in byte 3 .. channel 4 in byte 0, one entry every ScopeTimer x 102.4 us; ScopePtr
+    ' points at the newest entry.
     Private Sub ScopeRecord()
         Dim Base As Integer = A("ScopeData")
         If Base < 0 Then Return
@@ -450,8 +454,10 @@ Public Class DriveServer
             Dim Entry As Long = 0
             For Channel As Integer = 1 To 4
                 Dim Signal As Long = GetName("ScopeSignal" & Channel) And &HFFFF
-                Dim Sample As Long = Live(CInt(Signal And &H3FF), T0 + k * Interval)
-                Dim SelectedByte As Long = (Sample >> CInt(8 * ((Signal >> 14) And 3))) And &HFF
+                Dim Address As Integer = CInt(Signal And &H3FF)
+                Dim Sample As Long = Live(Address, T0 + k * Interval)
+                Dim Shift As Integer = Math.Max(0, If(Bits.ContainsKey(Address), Bits(Address), 8) \ 8 - 1 - CInt((Signal >> 14) And 3))
+                Dim SelectedByte As Long = (Sample >> (8 * Shift)) And &HFF
                 Entry = Entry Or (SelectedByte << (8 * (4 - Channel)))
             Next
             Put(Base + k, Entry)
