@@ -100,9 +100,7 @@ Public MustInherit Class C_DialogFilePageBase
     End Sub
 
     Protected Sub CommentShow(ByVal File As C_FileBase)
-        ' VB array bounds are inclusive, so this array holds CommentLines() + 1 entries. The last
-        ' entry is never assigned.
-        Dim commentString(File.CommentLines()) As String
+        Dim commentString(File.CommentLines() - 1) As String
 
         For lineIdx As Integer = 0 To File.CommentLines() - 1
             commentString(lineIdx) = File.CommentGetLine(lineIdx)
@@ -235,7 +233,7 @@ Public MustInherit Class C_DialogFilePageBase
 
         CB_BusSystems.Visible = False
         CB_BusSystems.Enabled = CB_ParamUsr.Checked
-        CB_BusSystems.Checked = Options.GetItem("Bussystem", Boolean.TrueString).GetBoolean(False)
+        CB_BusSystems.Checked = Options.GetItem("BusSystems", Boolean.TrueString).GetBoolean(False)
 
         CB_Other.Visible = False
         CB_Other.Enabled = CB_ParamUsr.Checked

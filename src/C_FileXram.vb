@@ -73,7 +73,7 @@ Public Class C_FileXram
                 ' A single-column line takes the slot after the one last written.
                 If items.Items = 1 Then ' 1 column - address is generated automaticly
                     ix += 1
-                    value = Integer.Parse(items.Field(1))
+                    value = Integer.Parse(items.Field(0))
                 ElseIf items.Items >= 2 Then
                     ' An address outside 0..4095 indexes past the buffer, and the exception ends
                     ' reading.
