@@ -95,6 +95,13 @@ Public Class PageJobControlEditor
         Return (True)
     End Function
 
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.PdoHandler - 1) {}
+        For Slot As E_MT = E_MT.XWORD0 To E_MT.PdoHandler
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString(), Slot)
+        Next
+    End Sub
+
     Public Overrides Sub VariablesUpdate()
         Var.XWord(0) = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 1), C_RegisterTypes.E_DataType.HEX16)
         Var.XWord(1) = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 2), C_RegisterTypes.E_DataType.HEX16)

@@ -39,6 +39,13 @@ Public Class PageJobControlGeneral
 
     End Sub
 
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.AsDefDecLim - 1) {}
+        For Slot As E_MT = E_MT.TechHandler To E_MT.AsDefDecLim
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString(), Slot)
+        Next
+    End Sub
+
     ''' <summary>
     ''' Copies the PAGE_RT items into Var, decoding each with its register type: both handlers as
     ''' UNSIGNED8, speed as SPEED, both ramps as RAMP.

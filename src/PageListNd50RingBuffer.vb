@@ -25,6 +25,10 @@ Public Class PageListNd50RingBuffer
 
     End Sub
 
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping() {New C_NovobusMapping("ParamControl", E_MT.ParamControl)}
+    End Sub
+
     Public Overrides Sub VariablesUpdate()
         Var.ParamControl = Dic.Types.Btp64ToInteger(map.getData(C_NbMap.E_MI.PAGE_RT, CInt(E_MT.ParamControl)), C_RegisterTypes.E_DataType.STRING32)
     End Sub

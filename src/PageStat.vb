@@ -52,6 +52,13 @@ Partial Public Class PageStat
         SI_Counter19
     End Enum
 
+    Protected Overrides Sub VariablesDefines()
+        LocalMappingTable = New C_NovobusMapping(E_MT.SI_Counter19 - 1) {}
+        For Slot As E_MT = E_MT.SI_RegIndexQuery To E_MT.SI_Counter19
+            LocalMappingTable(Slot - 1) = New C_NovobusMapping(Slot.ToString().Substring(3), Slot)
+        Next
+    End Sub
+
     Public Overrides Sub VariablesUpdate()
         Var.RegIndexQuery = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 1), C_RegisterTypes.E_DataType.REGMAPPING)
         Var.RegIndexShow = Dic.Types.Btp64ToInteger(Map.getData(C_NbMap.E_MI.PAGE_RT, 2), C_RegisterTypes.E_DataType.REGMAPPING)
