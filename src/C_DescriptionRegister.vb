@@ -1166,6 +1166,7 @@ Public Class C_DescriptionXram
 
         DataTypeUsr = E_DataType.SIGNED16
         DataTypeRaw = E_DataType.HEX16
+        DataTypeHex = E_DataType.HEX16
 
         ' dummy entry
         SiUnitName = C_DescriptionBase.NoUnit
@@ -1209,6 +1210,7 @@ Public Class C_DescriptionXram
 
         DataTypeUsr = E_DataType.SIGNED16
         DataTypeRaw = E_DataType.HEX16
+        DataTypeHex = E_DataType.HEX16
 
         ' dummy entry
         SiUnitName = C_DescriptionBase.NoUnit

@@ -381,7 +381,9 @@ Public Class C_PageMonitorBaseV3
             End Select
 
             'calculate height of a row
-            DGV_Register.Rows(Row.Index).Height = DGV_Register.Rows(Row.Index).GetPreferredHeight(Row.Index, DataGridViewAutoSizeRowMode.AllCells, True)
+            ' Mono leaves the cell padding out of the preferred height and then draws no wrapped
+            ' text at all (names, units), so the padding is added.
+            DGV_Register.Rows(Row.Index).Height = DGV_Register.Rows(Row.Index).GetPreferredHeight(Row.Index, DataGridViewAutoSizeRowMode.AllCells, True) + Cells(ColIndex.Unit).Style.Padding.Vertical
 
         Catch Exc
             Dic.Log(GetPageName() & ": change register error (" & Row.Index.ToString & "). (" & Exc.Message & ")")
@@ -853,6 +855,8 @@ Public Class C_PageMonitorBaseV3
         NoAccessCell.Description = "no access"
         'Value
         Cells(ColIndex.Value) = New DataGridViewTextBoxCell()
+        ' Mono inserts the new cell instead of replacing the old one, so the old one is dropped.
+        If DGV_Register.ColumnCount < Cells.Count Then Cells.RemoveAt(ColIndex.Value + 1)
         Cells(ColIndex.Value).Style.Alignment = DataGridViewContentAlignment.MiddleRight
         Cells(ColIndex.Value).Value = String.Empty
         'Unit
@@ -878,6 +882,7 @@ Public Class C_PageMonitorBaseV3
         HeaderCell.Description = "header"
         'Value
         Cells(ColIndex.Value) = New DataGridViewTextBoxCell()
+        If DGV_Register.ColumnCount < Cells.Count Then Cells.RemoveAt(ColIndex.Value + 1)
         ' Header rows show their text centred in the value column in the grid's default font, with
         ' the name column left blank.
         Cells(ColIndex.Value).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -911,6 +916,7 @@ Public Class C_PageMonitorBaseV3
         IoClassCell.Description = Row.RegDesc.GetIoClassText
         'Value
         Cells(ColIndex.Value) = New DataGridViewTextBoxCell()
+        If DGV_Register.ColumnCount < Cells.Count Then Cells.RemoveAt(ColIndex.Value + 1)
         Cells(ColIndex.Value).Style.Alignment = DataGridViewContentAlignment.MiddleRight
         Cells(ColIndex.Value).Style.Font = FontValue
         Cells(ColIndex.Name).Style.Padding = New Padding(1, 1, 2, 2)
@@ -942,6 +948,7 @@ Public Class C_PageMonitorBaseV3
         IoClassCell.Description = Row.RegDesc.GetIoClassText
         'Value
         Cells(ColIndex.Value) = New DataGridViewImageCell
+        If DGV_Register.ColumnCount < Cells.Count Then Cells.RemoveAt(ColIndex.Value + 1)
         Cells(ColIndex.Value).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
         ' This image stands in for the value until the first valid display update draws the lamps.
         Cells(ColIndex.Value).Value = My.Resources.IoClassAccessNo

@@ -93,7 +93,7 @@ Public Class DialogLogger
                 StringLine &= vbTab
                 For LoopCounter = 0 To DGV_Register.RowCount - 1
                     ' Every value, including the last, is followed by a tab.
-                    StringLine &= DGV_Register.Rows(LoopCounter).Cells(2).Value.ToString
+                    StringLine &= Convert.ToString(DGV_Register.Rows(LoopCounter).Cells(2).Value)
                     StringLine &= vbTab
                 Next
 
@@ -159,6 +159,13 @@ Public Class DialogLogger
         ' The form hides instead of closing, so the timer handler and an open log file stay in
         ' place.
         Me.Hide()
+    End Sub
+    Private Sub DialogLogger_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The title bar's close button hides the form too: the page shows this same form again.
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
     Private Sub CN_Run_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Run.CheckedChanged
         If CB_Run.Checked Then

@@ -173,7 +173,9 @@ Public Class DialogRegisterValueFields
 
                     cpt = field.AddFieldValue(cpt, result)
 
-                    DGV_List.Rows(i).Cells(1).Value = field.Value2String(result)
+                    ' Set only when the text differs: setting an equal value raises
+                    ' CellValueChanged again under Mono, which would call this again.
+                    If CStr(strg) <> field.Value2String(result) Then DGV_List.Rows(i).Cells(1).Value = field.Value2String(result)
                 Else
 
                     strg = DGV_List.Rows.Item(i).Cells(0).Value
@@ -232,6 +234,9 @@ Public Class DialogRegisterValueFields
         ' The radio clearing must run before ValueChanged, or the value would still include the
         ' other options of the group.
         If (AllowEdit And (e.ColumnIndex = 0)) Then
+            ' Mono raises this before it commits the tick and raises no dirty state change for
+            ' it, so the tick is committed here first.
+            DGV_List.CommitEdit(DataGridViewDataErrorContexts.Commit)
             DGV_List.SuspendLayout()
             RadioButtonBehaviour(e.RowIndex)
             ValueChanged()

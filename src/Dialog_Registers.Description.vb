@@ -152,9 +152,10 @@ Public Class DialogRegisterDescription
 #Region "List button's"
 
     ''' <summary>
-    ''' Bound to CellClick, so a click on any cell updates the value.
+    ''' Bound to CellMouseClick, so a click on any cell updates the value. (Mono raises CellClick
+    ''' before it selects the clicked row.)
     ''' </summary>
-    Private Sub DGV_List_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_List.CellClick
+    Private Sub DGV_List_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGV_List.CellMouseClick
         Me.ValueChanged()
     End Sub
 

@@ -61,6 +61,8 @@ Public Class PageMonitorXramV3
             CellCollection(2).Style.Font = DGV_Register.Columns(2).DefaultCellStyle.Font
             CellCollection(2).Value = String.Empty
             CellCollection(3).Value = Dic.Types.GetUnitName(Row.RegDesc.GetUsrDataType)
+            ' As the base page does: Mono draws no wrapped text in a row without room for the padding.
+            DGV_Register.Rows(SubIndex).Height = DGV_Register.Rows(SubIndex).GetPreferredHeight(SubIndex, DataGridViewAutoSizeRowMode.AllCells, True) + CellCollection(3).Style.Padding.Vertical
             NbMapResize(NbMaxItem)
             Map.setObj(C_NbMap.E_MI.PAGE_RT, NbMaxItem, Row.RegDesc.GetAddress, C_NbMap.E_ObjSize.ND_XWORD)
         Catch ex As Exception
