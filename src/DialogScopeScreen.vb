@@ -393,7 +393,7 @@ Public Partial Class DialogScopeScreen
             ' samples set up in Configure.
             For i = 0 To Signal0Time.Length - 1
                 SignalName = SignalName & i.ToString("0") & vbTab
-                SignalName = SignalName & Signal0Time(i).ToString("0.0") & vbTab
+                SignalName = SignalName & (1000 * Signal0Time(i)).ToString("0.0") & vbTab
                 ' Raw values are shifted by SignalShift before formatting, so raw 5 with shift 2
                 ' is written as 20 increments.
                 SignalName = SignalName & dic.Types.IncrementsToString(Signal1Time(i) << Shift(1), DataType(1), False, 1) & vbTab
