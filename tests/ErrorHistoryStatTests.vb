@@ -26,7 +26,8 @@ Public Class ErrorHistoryStatTests
         Using S As New DriveSession()
             Dim Page As PageErrorHistory = S.ShowPage(Of PageErrorHistory)()
             Dim Hour0 As DataGridViewCell = Page.DGV_History.Rows(0).Cells(Page.DGVC_Hour.Index)
-            S.WaitFor(Function() CStr(Hour0.Value) = "1520")
+            ' Stop once the read has moved past row 0, so Resume does not read it again.
+            S.WaitFor(Function() CStr(Hour0.Value) = "1520" AndAlso CStr(Page.DGV_History.Rows(1).Cells(Page.DGVC_Hour.Index).Value) <> "")
             Page.TSMI_Stop.PerformClick()
             S.Pump(300)
             Assert.Equal("", CStr(Page.DGV_History.Rows(32).Cells(Page.DGVC_Hour.Index).Value))
