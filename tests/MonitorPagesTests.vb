@@ -6,11 +6,7 @@ Public Class MonitorPagesTests
 
     ''' <summary>A double-click on a cell of the page's grid, as the mouse gives it.</summary>
     Private Shared Sub DoubleClick(ByVal Page As C_PageMonitorBaseV3, ByVal Column As Integer, ByVal Row As Integer)
-        Raise(Page.DGV_Register, "OnCellDoubleClick", New DataGridViewCellEventArgs(Column, Row))
-    End Sub
-
-    Private Shared Sub Raise(ByVal Grid As DataGridView, ByVal Method As String, ByVal Args As EventArgs)
-        GetType(DataGridView).GetMethod(Method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Grid, {Args})
+        UserHand.Raise(Page.DGV_Register, "OnCellDoubleClick", New DataGridViewCellEventArgs(Column, Row))
     End Sub
 
     Private Shared Function Cell(ByVal Page As C_PageMonitorBaseV3, ByVal Row As Integer, ByVal Column As Integer) As String
@@ -49,7 +45,7 @@ Public Class MonitorPagesTests
             S.WaitFor(Function() S.Drive.ValueByName("AsDefSpeed") = 1500)
             Edit(Of DialogRegisterValueFields)(Page, "Control word", Sub(D)
                                                                          D.DGV_List.CurrentCell = D.DGV_List.Rows(1).Cells(0)
-                                                                         Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 1))
+                                                                         UserHand.Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 1))
                                                                      End Sub)
             S.WaitFor(Function() S.Drive.ValueByName("Control") = &H83)
             Edit(Of DialogRegisterValueJob)(Page, "Operation mode", Sub(D) D.TB_Pattern.Text = "Current control")
@@ -180,11 +176,11 @@ Public Class MonitorPagesTests
             Assert.Equal(&H501, D.SelectionGet())
             ' A click that clears a tick counts at once.
             D.DGV_List.CurrentCell = D.DGV_List.Rows(0).Cells(0)
-            Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
+            UserHand.Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
             Assert.Equal(&H500, D.SelectionGet())
             ' The whole-value option clears the number field's bits too.
             D.DGV_List.CurrentCell = D.DGV_List.Rows(2).Cells(0)
-            Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 2))
+            UserHand.Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 2))
             Assert.Equal("0000", D.TB_Value.Text)
         End Using
     End Sub

@@ -4,31 +4,24 @@
 ''' </summary>
 Public Class MotorPageTests
 
-    ' Picks the sin/cos encoder in the feedback dialog and confirms the scaling warning.
-    Private Shared Sub ChooseEncoder(ByVal Open As Form)
-        If TypeOf Open Is DialogFeedback40 Then
-            Dim Dialog As DialogFeedback40 = CType(Open, DialogFeedback40)
-            Dialog.TB_Pattern.Text = "sin/cos"
-            Dialog.BN_Accept.PerformClick()
-        ElseIf TypeOf Open Is DialogWarningScaling Then
-            CType(Open, DialogWarningScaling).BN_Accept.PerformClick()
-        End If
-    End Sub
-
     <Fact>
     Public Sub FeedbackChoicePolesAndCalculateWriteTheCommutationFactors()
         Using S As New DriveSession()
             Dim Page As PageMotorGeneral = S.ShowPage(Of PageMotorGeneral)()
             S.WaitFor(Function() Page.BN_Calculate.Enabled)
-            Using New DialogAnswer(AddressOf ChooseEncoder)
-                Page.BN_FeedbackChoose.PerformClick()
-            End Using
+            ' Picks the sin/cos encoder and confirms the scaling warning.
+            UserHand.OnNextDialog(Of DialogFeedback40)(Sub(D)
+                                                          D.TB_Pattern.Text = "sin/cos"
+                                                          D.BN_Accept.PerformClick()
+                                                      End Sub)
+            UserHand.OnNextDialog(Of DialogWarningScaling)(Sub(D) D.BN_Accept.PerformClick())
+            Page.BN_FeedbackChoose.PerformClick()
             S.WaitFor(Function() S.Drive.ValueByName("FeedbackInformation") = 2 AndAlso S.Drive.ValueByName("ScFactor") = 2 _
                 AndAlso S.Drive.ValueByName("EncMcShift") = 2)
             Assert.True(S.Form.Dic.LanrivelNeedsReset)
 
             ' An odd pole count is rounded down to an even one.
-            UserInput.TypeText(Page.RTTB_Poles, "7")
+            UserHand.TypeInto(Page.RTTB_Poles, "7")
             S.WaitFor(Function() S.Drive.ValueByName("McMotorPoles") = 6)
             S.WaitFor(Function() Page.RTTB_Poles.Text = "6" AndAlso Page.BN_Calculate.Enabled _
                 AndAlso Page.LB_FBInfoName.Text = "Encoder, Sin/cos encoder, 1024 lines")
@@ -45,11 +38,8 @@ Public Class MotorPageTests
         Using S As New DriveSession()
             Dim Page As PageMotorGeneral = S.ShowPage(Of PageMotorGeneral)()
             S.WaitFor(Function() Page.BN_Autojustage.Enabled)
-            Using New DialogAnswer(Sub(Open As Form)
-                                       If TypeOf Open Is DialogWarningAutoJustage Then CType(Open, DialogWarningAutoJustage).BN_Accept.PerformClick()
-                                   End Sub)
-                Page.BN_Autojustage.PerformClick()
-            End Using
+            UserHand.OnNextDialog(Of DialogWarningAutoJustage)(Sub(D) D.BN_Accept.PerformClick())
+            Page.BN_Autojustage.PerformClick()
             ' Only mode 3 with the inverter and setpoint enabled moves the offset.
             S.WaitFor(Function() S.Drive.ValueByName("McAngleOffset") = &H800)
             S.WaitFor(Function() S.Form.Explorer.TC_PageTree.Enabled AndAlso Page.BN_Autojustage.Enabled)

@@ -19,7 +19,7 @@ Public Class ScalingPagesTests
 
             ' Revolutions with 3 decimals: 1000 / 65536 per increment.
             Page.DGV_SiUnit.CurrentCell = Page.DGV_SiUnit.Rows(Codes.IndexOf("1/2/3")).Cells(0)
-            UserInput.Raise(Page.DGV_SiUnit, "OnCellContentClick", New DataGridViewCellEventArgs(0, Codes.IndexOf("1/2/3")))
+            UserHand.Raise(Page.DGV_SiUnit, "OnCellContentClick", New DataGridViewCellEventArgs(0, Codes.IndexOf("1/2/3")))
             S.WaitFor(Function() S.Drive.ValueByName("PositionScaleUnit") = C_SiUnit.Parse("1/2/3"))
             Assert.Equal(1000.0F / 65536.0F, FloatOf(S.Drive.ValueByName("PositionScale")))
             S.WaitFor(Function() S.Form.Explorer.TssPosition.Text.EndsWith(" rev") AndAlso Page.RB_PositiveDirection.Checked)
@@ -56,9 +56,9 @@ Public Class ScalingPagesTests
 
             ' Gear turns in the high half, motor turns in the low half.
             S.WaitFor(Function() Page.TB_MotorInput.Enabled)
-            UserInput.TypeText(Page.RB_GearOutput, "3")
+            UserHand.TypeInto(Page.RB_GearOutput, "3")
             S.WaitFor(Function() S.Drive.ValueByName("GearFactor") = &H30001)
-            UserInput.TypeText(Page.TB_MotorInput, "2")
+            UserHand.TypeInto(Page.TB_MotorInput, "2")
             S.WaitFor(Function() S.Drive.ValueByName("GearFactor") = &H30002)
             S.Pump(300)
             Assert.Equal("3", Page.RB_GearOutput.Text)
@@ -133,59 +133,4 @@ Public Class ScalingPagesTests
         Assert.False(Unknown.IsValid() Or Unknown.IsRotary() Or Unknown.IsLinear())
     End Sub
 
-End Class
-
-''' <summary>A person's click or key on a control, raised as the control raises it.</summary>
-Friend Module UserInput
-
-    Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
-        Target.GetType().GetMethod(Method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, New Object() {Args})
-    End Sub
-
-    ''' <summary>Types Text into a real-time box and accepts it with Enter.</summary>
-    Public Sub TypeText(ByVal Box As C_RealTimeTextBoxBasic, ByVal Text As String)
-        Box.Text = Text
-        Raise(Box, "OnKeyDown", New KeyEventArgs(Keys.Back))
-        Raise(Box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-    End Sub
-
-    ''' <summary>Images compared pixel by pixel (the resources give a new object each time).</summary>
-    Public Function SameImage(ByVal A As Drawing.Image, ByVal B As Drawing.Image) As Boolean
-        Dim X As New Drawing.Bitmap(A)
-        Dim Y As New Drawing.Bitmap(B)
-        If X.Size <> Y.Size Then Return False
-        For i As Integer = 0 To X.Width - 1
-            For j As Integer = 0 To X.Height - 1
-                If X.GetPixel(i, j) <> Y.GetPixel(i, j) Then Return False
-            Next
-        Next
-        Return True
-    End Function
-
-End Module
-
-''' <summary>
-''' Answers the modal dialogs that open while it lives, as a person would, through a timer that runs
-''' inside the dialog's message loop.
-''' </summary>
-Friend Class DialogAnswer
-    Implements IDisposable
-
-    Private WithEvents Clock As New Timer With {.Interval = 50}
-    Private ReadOnly Answer As Action(Of Form)
-
-    Public Sub New(ByVal NewAnswer As Action(Of Form))
-        Answer = NewAnswer
-        Clock.Start()
-    End Sub
-
-    Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
-        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Open.Modal AndAlso Open.Visible Then Answer(Open)
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Clock.Dispose()
-    End Sub
 End Class

@@ -11,8 +11,8 @@ Public Class TroubleshootingPageTests
             Dim Fault As Drawing.Image = Global.ZentaZo.My.Resources.Resources.ResultFalse
             ' The stand-in starts ready, with 240 V on the DC bus.
             S.WaitFor(Function() Page.LB_DcbValue.Text = "240.000 V")
-            Assert.True(UserInput.SameImage(Page.PB_DcbVoltageTooLow.Image, Ok))
-            Assert.True(UserInput.SameImage(Page.PB_ErrorState.Image, Ok))
+            Assert.True(UserHand.SameImage(Page.PB_DcbVoltageTooLow.Image, Ok))
+            Assert.True(UserHand.SameImage(Page.PB_ErrorState.Image, Ok))
 
             ' Error pending, limit switch, blocked, not ready, feedback not ready, reference lost;
             ' error 1104 names the register in ErrorInfo0; 60 V; both digital inputs.
@@ -25,7 +25,7 @@ Public Class TroubleshootingPageTests
             For Each Icon As PictureBox In {Page.PB_ErrorState, Page.PB_LimitSwitch, Page.PB_MotorBlocked, Page.PB_ReadyToOperate,
                     Page.PB_FeedbackNotReady, Page.PB_DcbVoltageTooLow, Page.PB_ReferencePositionLost, Page.PB_CheckRegister,
                     Page.PB_SpeedSetpointZero, Page.PB_ControlStop, Page.PB_ControlDisable, Page.PB_GpInDisabled, Page.PB_GpInStop}
-                Assert.True(UserInput.SameImage(Icon.Image, Fault), Icon.Name)
+                Assert.True(UserHand.SameImage(Icon.Image, Fault), Icon.Name)
             Next
         End Using
     End Sub
