@@ -27,4 +27,20 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LogoPageAndInfoDialogShowTheProgramAndTheDrive()
+        Using S As New DriveSession()
+            Dim Logo As PageLogo = DriveSession.PagesOf(S.Form.Explorer).OfType(Of PageLogo)().First()
+            Assert.True(Logo.Visible)
+            Assert.True(Uri.IsWellFormedUriString(Logo.LB_Link.Text, UriKind.Absolute))
+            Dim Shown As String = Nothing
+            UserHand.OnNextDialog(Of DialogInfo)(Sub(D)
+                                                     Shown = D.LB_DeviceId.Text & " " & D.Lb_Mode.Text
+                                                     D.Close()
+                                                 End Sub)
+            S.Form.TsmInfo.PerformClick()
+            Assert.Equal("4.1-1.00-05 EXPERT", Shown)
+        End Using
+    End Sub
+
 End Class
