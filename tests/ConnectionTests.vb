@@ -33,4 +33,20 @@ Public Class ConnectionTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ConnectionDialogReconnectsAndKeepsTheSettings()
+        Using S As New DriveSession()
+            UserHand.OnNextDialog(Of DialogConnect)(Sub(D)
+                                                        D.NUD_RefreshTime.Value = 200
+                                                        D.BN_Accept.PerformClick()
+                                                    End Sub)
+            S.Form.TsmConnection.PerformClick()
+            Assert.Equal(200, S.Form.TimerCycle.Interval)
+            Assert.Contains("RefreshTime=200", File.ReadAllText(Path.Combine(Application.StartupPath, "options.txt")))
+            ' The dialog closed the connection and opened it again.
+            Assert.True(S.Form.Map.IsOpen())
+            S.WaitFor(Function() S.Form.Map.IsDataValid(C_NbMap.E_MI.EXPLORER_RT))
+        End Using
+    End Sub
+
 End Class
