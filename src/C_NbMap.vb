@@ -231,7 +231,7 @@ Public Class C_NbMap
             MyBytesRx = 0
         End If
         Try
-            ClientSocket.BeginReceive(MyBufferRx, MyBytesRx, MyBufferRx.Length - MyBytesRx, SocketFlags.None, AddressOf OnMessageReceiveHead, 0)
+            ClientSocket.BeginReceive(MyBufferRx, MyBytesRx, MyBufferRx.Length - MyBytesRx, SocketFlags.None, AddressOf OnMessageReceiveHead, ClientSocket)
         Catch ex As Exception
             If Not IsNothing(dic) Then
                 dic.Log("NbMap tab receive error " + ex.Message)
@@ -288,6 +288,11 @@ Public Class C_NbMap
 
     Private Sub OnMessageReceiveHead(ByVal AsynchronResult As IAsyncResult)
         Dim BytesRx As Integer
+
+        ' Under Mono a closed socket's receive ends here after a reconnect and would break the new socket.
+        If AsynchronResult.AsyncState IsNot ClientSocket Then
+            Return
+        End If
 
         ' receive bytes
         Try

@@ -46,6 +46,12 @@ Public Class ConnectionTests
             ' The dialog closed the connection and opened it again.
             Assert.True(S.Form.Map.IsOpen())
             S.WaitFor(Function() S.Form.Map.IsDataValid(C_NbMap.E_MI.EXPLORER_RT))
+            ' Reconnects as the dialog makes them: an old socket's ended receive must not break the new one.
+            For Attempt As Integer = 1 To 30
+                S.Form.Map.close()
+                Assert.True(S.Form.Map.open(S.Form.Conn))
+                S.WaitFor(Function() S.Form.Map.IsDataValid(C_NbMap.E_MI.EXPLORER_RT), 3000)
+            Next
         End Using
     End Sub
 
