@@ -54,13 +54,20 @@ Public Class FormMain
         Explorer.PrepareForDeviceGeneric()
         If Not IsOpened Then
             Dic.Log("FormMain: no NbServer answered at " & Conn.IpAddress & ":" & Conn.TcpPort.ToString())
-            Explorer.ShowMessage(C_DeviceExplorerDeviceBase.E_MessageMark.ErrorMark, _
-                "No NbServer answered at " & Conn.IpAddress & ":" & Conn.TcpPort.ToString() & ".")
         End If
         ConnectionStateShow()
 
         TimerCycle.Interval = Conn.RefreshTime
         TimerCycle.Start()
+    End Sub
+
+    ' The tree brings its first page to the front when the form is shown (under Mono even after
+    ' Shown), so the message is raised over it once the form has been shown.
+    Private Sub FormMain_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        If Not Map.IsOpen() Then
+            BeginInvoke(New MethodInvoker(Sub() Explorer.ShowMessage(C_DeviceExplorerDeviceBase.E_MessageMark.ErrorMark, _
+                "No NbServer answered at " & Conn.IpAddress & ":" & Conn.TcpPort.ToString() & ".")))
+        End If
     End Sub
 #End Region
 

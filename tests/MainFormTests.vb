@@ -23,7 +23,14 @@ Public Class MainFormTests
             Assert.False(Form.Map.IsDataValid(C_NbMap.E_MI.EXPLORER_RT))
             Assert.Equal("---", Form.Explorer.TssErrorCode.Text)
             Assert.Equal("no server", Form.TsslConnection.Text)
+            ' Shown, the tree brings its first page to the front; the message must stay over it.
+            Form.Show()
+            Application.DoEvents()
             Assert.Contains("No NbServer answered", Form.Explorer.TB_Message.Text)
+            Assert.True(Form.Explorer.PN_MessageBox.Visible)
+            Dim MessageIndex As Integer = Form.Explorer.Controls.GetChildIndex(Form.Explorer.PN_MessageBox)
+            Assert.All(Pages.Where(Function(Page) Page.Visible), _
+                Sub(Page) Assert.True(MessageIndex < Form.Explorer.Controls.GetChildIndex(Page), Page.Name))
         End Using
     End Sub
 
