@@ -9,10 +9,10 @@ Public Class C_DescFieldHex
         Try
             ' A bad mask, a missing column or a wrong specifier falls back to a one-bit field at
             ' bit 0.
-            GroupBits = Integer.Parse(NewFields.Field(0), Globalization.NumberStyles.AllowHexSpecifier)
             If Not NewFields.Field(2) = "hex" Then
                 Throw New Exception("# invalid field hex specifier " & NewName & "!")
             End If
+            GroupBits = Integer.Parse(NewFields.Field(0), Globalization.NumberStyles.AllowHexSpecifier)
             CreateInfoFromGroupBits()
         Catch ex As Exception
             CreateInfoAfterCrash()
