@@ -47,7 +47,7 @@ Public MustInherit Class C_DescFieldNumber
         TempGroupBits = GroupBits
         Offset = 0
         Length = 0
-        While (TempGroupBits And &H1) = 0
+        While TempGroupBits <> 0 AndAlso (TempGroupBits And &H1) = 0
             ' The shift copies the sign bit, so the And clears bit 31 to keep a mask that has bit
             ' 31 set from refilling with ones.
             TempGroupBits = (TempGroupBits >> 1) And &H7FFFFFFF
