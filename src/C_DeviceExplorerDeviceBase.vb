@@ -68,6 +68,7 @@ Partial Public Class C_DeviceExplorerDeviceBase
     Private PageChange As Boolean = False
     Private PageLock As Boolean = True
     Private PageClassic() As C_PageBase = New C_PageBase() {}
+    Private BoldNodeFont As Font = Nothing
     Private PageConfigureable() As PageMonitorConfigureableV3 = New PageMonitorConfigureableV3() {}
     Protected ControlStrip() As ControlStripItem_t = New ControlStripItem_t() {}
     Protected Dictionary As C_DictionaryApp = Nothing
@@ -267,7 +268,8 @@ Partial Public Class C_DeviceExplorerDeviceBase
             ' The logo page never gets a bold node.
             If PageClassic(newTag).GetPageContentsId() <> C_PageBase.E_PageContents.CompanyLogo Then
 
-                newNode.NodeFont = New Font(TC_PageTree.Font.FontFamily, TC_PageTree.Font.Size, FontStyle.Bold)
+                If IsNothing(BoldNodeFont) Then BoldNodeFont = New Font(TC_PageTree.Font.FontFamily, TC_PageTree.Font.Size, FontStyle.Bold)
+                newNode.NodeFont = BoldNodeFont
                 ' Reassigning the same text makes the TreeView re-measure the node, so the wider
                 ' bold label is not clipped.
                 newNode.Text = newNode.Text
@@ -766,11 +768,13 @@ Partial Public Class C_DeviceExplorerDeviceBase
                                 If csvFields.Items < 2 Then
 
                                     RegisterDefineFallback()
+                                    VariablesDefines()
                                     Dictionary.Log(FileName & ": too less fields in " & pageRegisterList.NameOfPage & ", " & inputLine)
 
                                 ElseIf 10 < csvFields.Items Then
 
                                     RegisterDefineFallback()
+                                    VariablesDefines()
                                     Dictionary.Log(FileName & ": too many fields in " & pageRegisterList.NameOfPage & ", " & inputLine)
                                 Else
 
