@@ -57,7 +57,7 @@ Partial Class C_DialogRegisterValueBase
         '
         'C_DialogRegisterValueBase
         '
-        Me.AcceptButton = Me.BN_Apply
+        Me.AcceptButton = Me.BN_Accept
         Me.CancelButton = Me.BN_Cancel
         Me.ClientSize = New System.Drawing.Size(344, 276)
         Me.Controls.Add(Me.BN_Apply)
