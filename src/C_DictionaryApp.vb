@@ -51,9 +51,11 @@ Public Class C_DictionaryApp
         DoScaleUnitsExist = NameIsInDataBase("PositionScale", False) And _
             NameIsInDataBase("SpeedScale", False) And _
             NameIsInDataBase("CurrentScale", False) And _
+            NameIsInDataBase("RampScale", False) And _
             NameIsInDataBase("PositionScaleUnit", False) And _
             NameIsInDataBase("SpeedScaleUnit", False) And _
-            NameIsInDataBase("CurrentScaleUnit", False)
+            NameIsInDataBase("CurrentScaleUnit", False) And _
+            NameIsInDataBase("RampScaleUnit", False)
         If DoScaleUnitsExist Then
             ' Eight sub indices, 1 to 8, matching E_MTEXT.
             Map.SubIndexAllocate(C_NbMap.E_MI.DICTIONARY_BG_EXT, 8)
