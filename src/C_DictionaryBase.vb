@@ -653,7 +653,6 @@ Public MustInherit Class C_DictionaryBase
 
                         'interprete line
                         Fields = New C_CsvFields(Line, ";")
-                        Line = String.Empty
                         ' Six or more fields make a register entry. Shorter lines may only be $
                         ' header lines, and anything else is logged and dropped.
                         If 6 <= Fields.Items Then
@@ -673,6 +672,7 @@ Public MustInherit Class C_DictionaryBase
                                 Call Log(vbTab & "- drop line '" & Fields.Field(0) & "'")
                             End If
                         End If
+                        Line = String.Empty
                     Catch ex As Exception
                         Call Log(AbsoluteFileName & ": # syntax error '" & Line & "' !")
                     End Try
