@@ -211,6 +211,7 @@ Public Class C_FileND4
             FileStream.Close()
 
         Catch ex As Exception
+            FileStream.Close()
             Explorer.ShowMessage( _
                 C_DeviceExplorerDeviceBase.E_MessageMark.ErrorMark, _
                 dic.GetMsg(C_DictionaryBase.E_Msg.ReadingFileFailed) & " " & ex.Message)
@@ -249,6 +250,10 @@ Public Class C_FileND4
             FileStream.Close()
 
         Catch ex As Exception
+            Try
+                FileStream.Close()
+            Catch
+            End Try
             Explorer.ShowMessage(C_DeviceExplorerDeviceBase.E_MessageMark.ErrorMark, dic.GetMsg(C_DictionaryBase.E_Msg.WritingFileFailed))
         End Try
         Return True
