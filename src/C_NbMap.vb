@@ -297,6 +297,12 @@ Public Class C_NbMap
         ' receive bytes
         Try
             BytesRx = ClientSocket.EndReceive(AsynchronResult)
+            If BytesRx = 0 Then
+                If Not IsNothing(dic) Then
+                    dic.Log("NbMap tab receive: connection closed by server")
+                End If
+                Return
+            End If
             MyBytesRx += BytesRx
 
         Catch ex As Exception
@@ -327,6 +333,9 @@ Public Class C_NbMap
         Dim SendBufferSize As Integer = 32768 ' 1024 * 32
 
         ' create new client socket
+        If Not IsNothing(ClientSocket) Then
+            ClientSocket.Close()
+        End If
         ClientSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         ' Both buffers are set to 32 KB and read back. The socket is rejected if the system
         ' reports a different size.
@@ -373,13 +382,14 @@ Public Class C_NbMap
 
         ' verify if we want to connect to the computer we are running on
         ThisIp = Dns.GetHostEntry(LOCAL_HOST_IP).AddressList(0)
-        ' A local server is started only for a loopback target. Shell returns without waiting for
-        ' the server to listen.
+        ' A local server is started only for a loopback target. Shell returns at once, so the
+        ' connect waits STARTUP_TIMEOUT for the server to listen.
         If ThisIp.Equals(ServerAddr) Or ServerAddr.ToString() = LOCAL_HOST_IP Then
 
             ' execute program as if it was started with a shortcut icon 
             ' so the working directory gets the default local application directory
             Microsoft.VisualBasic.Shell((ConnectionData.ServerPath + " -STARTSERVER"), AppWinStyle.NormalFocus)
+            Threading.Thread.Sleep(STARTUP_TIMEOUT)
 
         End If
 
@@ -399,12 +409,14 @@ Public Class C_NbMap
         Dim retry As Integer
 
         ' check timeout
+        ClientSocket.Blocking = False
         BytesLeft = 0
         retry = 0
         ' Up to 11 receive attempts with a 200 ms sleep after each one gives about 2.2 s per
         ' handshake step before the timeout exception.
         Do
             ' receive new data
+            BytesRx = 0
             Try
                 BytesRx = ClientSocket.Receive(VersionBuffer, BytesLeft, 4 - BytesLeft, SocketFlags.None)
             Catch exceptionVar As SocketException
@@ -439,6 +451,7 @@ Public Class C_NbMap
         BytesLeft = 0
         retry = 0
         Do
+            BytesRx = 0
             Try
                 BytesRx = ClientSocket.Receive(VersionString, BytesLeft, 4 - BytesLeft, SocketFlags.None)
             Catch exceptionVar1 As SocketException
@@ -466,6 +479,7 @@ Public Class C_NbMap
         BytesLeft = 0
         retry = 0
         Do
+            BytesRx = 0
             Try
                 BytesRx = ClientSocket.Receive(NovoSystrmBuffer, BytesLeft, 4 - BytesLeft, SocketFlags.None)
             Catch exceptionVar2 As SocketException
@@ -487,6 +501,7 @@ Public Class C_NbMap
         If BytesLeft <> 4 Then
             Throw New Exception("timeout receiving NOVOBUS slaves from server.")
         End If
+        ClientSocket.Blocking = True
 
 
         Return True
@@ -505,6 +520,9 @@ Public Class C_NbMap
             ' trace
             If Not IsNothing(dic) Then
                 dic.Log("NbMap open failed: " + ex.Message)
+            End If
+            If Not IsNothing(ClientSocket) Then
+                ClientSocket.Close()
             End If
 
             Return False
@@ -529,9 +547,7 @@ Public Class C_NbMap
 
         ' close client socket
         If Not IsNothing(ClientSocket) Then
-            If ClientSocket.Connected Then
-                ClientSocket.Close()
-            End If
+            ClientSocket.Close()
         End If
 
         ' reset all connected slots
@@ -600,7 +616,9 @@ Public Class C_NbMap
             Return
         End If
         If Not ClientSocket.Connected Then
-            dic.Log("C_NBMap: Connection unexpected broken.")
+            If Not IsNothing(dic) Then
+                dic.Log("C_NBMap: Connection unexpected broken.")
+            End If
             Return
         End If
 
@@ -653,7 +671,9 @@ Public Class C_NbMap
     End Sub
 
     Public Sub SubIndexFree(ByVal mi As E_MI)
+        Monitor.Enter(Me)
         ReDim Me.Table(mi).slot(-1)
+        Monitor.Exit(Me)
     End Sub
 
     Public Function GetSubIndices(ByVal mi As E_MI) As Integer

@@ -63,6 +63,16 @@ Public Class NbMapTests
             Map.close()
             Assert.False(Map.IsDataValid(C_NbMap.E_MI.PAGE_RT))
             Assert.Equal(0L, Map.getData(C_NbMap.E_MI.PAGE_RT, 1))
+
+            ' A server that takes the connection but sends no handshake: open gives up.
+            Dim Silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            Silent.Start()
+            Conn.TcpPort = CType(Silent.LocalEndpoint, Net.IPEndPoint).Port
+            Dim Opening As Threading.Tasks.Task(Of Boolean) = Threading.Tasks.Task.Run(Function() Map.open(Conn))
+            Dim Ended As Boolean = Opening.Wait(15000)
+            Silent.Stop()
+            Assert.True(Ended)
+            Assert.False(Opening.Result)
         Finally
             Close()
         End Try
