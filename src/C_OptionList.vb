@@ -28,7 +28,7 @@ Public Class C_OptionList
     ''' are appended, and nothing is removed. A missing file is only logged and the defaults stay.
     ''' </summary>
     Public Sub Read()
-        Dim File As StreamReader
+        Dim File As StreamReader = Nothing
         Dim Line As String
         Dim FilePath, DirName As String
         Dim CsvFields As C_CsvFields
@@ -67,12 +67,13 @@ Public Class C_OptionList
             Loop
             File.Close()
         Catch ex As Exception
+            If File IsNot Nothing Then File.Close()
             dic.Log("read error in option file '" & FilePath & "' (" & ex.Message & ")")
         End Try
     End Sub
 
     Public Sub Write()
-        Dim File As TextWriter
+        Dim File As TextWriter = Nothing
         Dim FilePath, DirName As String
         Dim i As Integer
 
@@ -87,6 +88,12 @@ Public Class C_OptionList
             Next i
             File.Close()
         Catch ex As Exception
+            If File IsNot Nothing Then
+                Try
+                    File.Close()
+                Catch
+                End Try
+            End If
             dic.Log("write error in option file '" & FilePath & "' (" & ex.Message & ")")
         End Try
     End Sub
