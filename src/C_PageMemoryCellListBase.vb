@@ -29,10 +29,10 @@ Public Class C_PageMemoryCellListBase
         MemoryCellList(RowIndex) = RegDesc
         DGV_Register.Rows.Add()
         With DGV_Register.Rows(RowIndex)
-            .Cells(0).Value = MemoryCellList(RowIndex).GetName
+            .Cells(0).Value = GetName(RowIndex)
             ' The address is shown as four hex digits, e.g. 26 becomes "001A". GetAddress parses
             ' this text back.
-            .Cells(1).Value = MemoryCellList(RowIndex).GetAddress.ToString("X4")
+            .Cells(1).Value = If(IsNothing(RegDesc), "", MemoryCellList(RowIndex).GetAddress.ToString("X4"))
             .Cells(2).Value = ""
             .Cells(3).Value = ""
             If IsNothing(RegDesc) Then
