@@ -80,6 +80,7 @@ Partial Public Class C_PageMemoryCellListIndirect
     ''' </summary>
     Private Sub StartResume()
         ActionStep = E_ActionStep.ReadStart
+        PB_Address.Value = RowIndexAction
         TSMI_Read.Enabled = False
         TSMI_Write.Enabled = False
         TSMI_Stop.Enabled = True
