@@ -1073,6 +1073,9 @@ Public Class C_PageMonitorBaseV3
         ' be at least 4 px wide and the row taller than 2 px.
         ImageSep = (Row.ImageField.Width - 16 * Row.ImageField.BitWidth) \ 4
         ImageBitLocation = 16 * Row.ImageField.BitWidth + 3 * ImageSep
+        If Row.ImageBulbs IsNot Nothing Then
+            Row.ImageBulbs.Dispose()
+        End If
         Row.ImageBulbs = New Bitmap(ImageBitLocation, Row.ImageField.BitHeight)
         ' Sixteen positions are always made, so 8-bit lamp types also get sixteen lamps.
         ReDim Row.ImageField.BitPosition(15)
@@ -1240,7 +1243,7 @@ Public Class C_PageMonitorBaseV3
             If Not DGV_Register.Rows(Row.Index).Selected Then
                 Continue For
             End If
-            If Row.RegDesc.IsWriteable Then
+            If Row.RegDesc.IsWriteable AndAlso Row.RowDesc.ClassOfContents <> C_PageRegisterRow.E_ItemClass.DataForDevice Then
                 EditValue(Row)
             Else
                 EditDeny()
