@@ -107,13 +107,12 @@ Public Class C_PageScale
 
     Protected Overrides Sub DisplayUpdate(ByVal IsdataValid As Boolean)
         If IsdataValid Then
-            ' The list is rebuilt only when the feedback type changes. Otherwise only the check
-            ' marks are moved.
+            ' The list is rebuilt only when the feedback type changes. The check marks are moved
+            ' on every update.
             If FitForFeedbackInfo <> Var.FeedbackInformation Then
                 SiUnitListCreate()
-            Else
-                SiUnitListUpdate()
             End If
+            SiUnitListUpdate()
             TB_ScaleFactor.Text = Dic.Types.IncrementsToString(Var.XScale, C_RegisterTypes.E_DataType.FLOAT32PKD, False, 1.0)
             ResolutionUpdate()
             RangeUpdate()
