@@ -77,6 +77,7 @@ Public Class C_RealTimeTextBoxBasic : Inherits TextBox
 
             ' save text
             TextPrevious = Me.Text
+            Me.Modified = False
 
             ' change color
             Me.ForeColor = Drawing.Color.Blue
@@ -225,8 +226,13 @@ Public Class C_RealTimeTextBoxBasic : Inherits TextBox
     End Sub
 
     Private Sub TextBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Leave
-        ' Losing focus accepts the input, and there is no cancel on leave.
-        EditAccept()
+        ' Losing focus accepts the input if the user changed it, otherwise it only releases the lock.
+        If Me.Modified Then
+            EditAccept()
+        Else
+            SetActivation()
+            Me.ForeColor = System.Drawing.SystemColors.WindowText
+        End If
     End Sub
 
     Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

@@ -63,6 +63,14 @@ Public Class ScalingPagesTests
             S.Pump(300)
             Assert.Equal("3", Page.RB_GearOutput.Text)
             Assert.Equal("2", Page.TB_MotorInput.Text)
+
+            ' Into the box and out again without typing writes nothing, though the drive's ratio changed meanwhile.
+            UserHand.Raise(Page.TB_MotorInput, "OnEnter", EventArgs.Empty)
+            S.Drive.ValueByName("GearFactor") = &H30005
+            S.Pump(300)
+            UserHand.Raise(Page.TB_MotorInput, "OnLeave", EventArgs.Empty)
+            S.WaitFor(Function() Page.TB_MotorInput.Text = "5")
+            Assert.Equal(&H30005L, S.Drive.ValueByName("GearFactor"))
         End Using
     End Sub
 
