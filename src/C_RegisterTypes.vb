@@ -527,8 +527,17 @@ Public Class C_RegisterTypes
                     ' not clamped here.
                     Increments = Math.Round(lValue)
 
+                Case E_DataType.POSGEAR32
+                    ' Text "upper/lower" puts upper into bits 16..31 and lower into bits 0..15.
+                    ' Text without a slash is converted as one number.
+                    Dim gearFields() As String = Text.Split("/"c)
+                    If (gearFields.Length = 2) Then
+                        Increments = (Integer.Parse(gearFields(0)) << 16) Or (Integer.Parse(gearFields(1)) And &HFFFF)
+                    Else
+                        Increments = Text
+                    End If
                 Case Else
-                    ' Every type not listed above, such as POSGEAR32 and PASSWORD, converts the
+                    ' Every type not listed above, such as PASSWORD, converts the
                     ' whole text as one number. Text that is not a number makes the call return
                     ' False.
                     Increments = Text
@@ -703,9 +712,9 @@ Public Class C_RegisterTypes
                     val = "**"
                 ElseIf (Data <= 4095) Then
                     val = "***"
-                ElseIf (Data <= 1048575) Then
+                ElseIf (Data <= 65535) Then
                     val = "****"
-                ElseIf (Data <= 16777215) Then
+                ElseIf (Data <= 1048575) Then
                     val = "*****"
                 ElseIf (Data <= 16777215) Then
                     val = "******"

@@ -35,10 +35,11 @@ Public Class RegisterTypesTests
     End Sub
 
     <Fact>
-    Public Sub PositionGearAndPasswordAreShownButNotReadAsText()
+    Public Sub PositionGearAndPasswordAreShownAndTheGearIsReadBack()
         Dim Value As Integer
         Assert.Equal({"9000/4000", "-1/2"}, {Dic.Types.IncrementsToString(&H23280FA0, C_RegisterTypes.E_DataType.POSGEAR32), Dic.Types.IncrementsToString(&HFFFF0002, C_RegisterTypes.E_DataType.POSGEAR32)})
-        Assert.False(Dic.Types.StringToIncrements("9000/4000", C_RegisterTypes.E_DataType.POSGEAR32, Value))
+        Assert.True(Dic.Types.StringToIncrements("-1/2", C_RegisterTypes.E_DataType.POSGEAR32, Value))
+        Assert.Equal(&HFFFF0002, Value)
         Assert.Equal({"input ...", "*", "****", "********"}, {0, 15, &H1A2B, Integer.MaxValue}.Select(Function(V) Dic.Types.IncrementsToString(V, C_RegisterTypes.E_DataType.PASSWORD)).ToArray())
     End Sub
 
