@@ -70,6 +70,7 @@ Public Class DialogConnect
         TB_IPAddress.Text = MyData.IpAddress
 
         ' done
+        CB_ReStart.Checked = False
         Initialized = True
     End Sub ' PreSelect()
 
@@ -143,8 +144,8 @@ Public Class DialogConnect
     End Sub ' CB_Port_SelectedIndexChanged()
 
     Private Sub TB_IPAddress_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_IPAddress.TextChanged
-        ' This also fires for changes made in code, so PreSelect and the server buttons can tick
-        ' restart after Configure cleared it.
+        ' This also fires for changes made in code, so the server buttons can tick restart;
+        ' PreSelect clears it again when it is done.
         CB_ReStart.Checked = True
     End Sub ' TB_IPAddress_TextChanged()
 

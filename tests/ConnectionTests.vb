@@ -38,6 +38,7 @@ Public Class ConnectionTests
         Using S As New DriveSession()
             UserHand.OnNextDialog(Of DialogConnect)(Sub(D)
                                                         D.NUD_RefreshTime.Value = 200
+                                                        D.CB_ReStart.Checked = True
                                                         D.BN_Accept.PerformClick()
                                                     End Sub)
             S.Form.TsmConnection.PerformClick()
