@@ -14,7 +14,7 @@ Public Class DialogFeedback40
         RegisterValueAccept = FeedbackInfoPrevious
         RegisterValueCancel = FeedbackInfoPrevious
         ListCreate()
-        SelectInList(FeedbackInfoPrevious.ToString)
+        SelectInList(FeedbackInfoPrevious.ToString("000"))
         TB_Value.Text = dic.FeedbackByInfo(FeedbackInfoPrevious).GetName()
         TB_Pattern.Text = dic.FeedbackByInfo(FeedbackInfoPrevious).GetName()
     End Sub
@@ -93,8 +93,10 @@ Public Class DialogFeedback40
         End Try
 
         DGV_List.Sort(DGV_List.Columns(4), System.ComponentModel.ListSortDirection.Descending)
-        DGV_List.FirstDisplayedScrollingRowIndex = 0
-        DGV_List.Rows(0).Selected = True
+        If (DGV_List.Rows.Count > 0) Then
+            DGV_List.FirstDisplayedScrollingRowIndex = 0
+            DGV_List.Rows(0).Selected = True
+        End If
         DGV_List.ResumeLayout()
     End Sub
 
