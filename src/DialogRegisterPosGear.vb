@@ -13,7 +13,7 @@ Public Class DialogRegisterPosGear
         Steps = Options.GetItem("Steps", "1").GetInteger(0)
         ' Setting Text raises TB_Steps_TextChanged, which saves to Options, so Options must
         ' already exist here.
-        LB_DistanceIncrementsValue.Text = dic.Types.IncrementsToString(Steps, C_RegisterTypes.E_DataType.SIGNED16, False, 1)
+        LB_DistanceIncrementsValue.Text = dic.Types.IncrementsToString(Steps, C_RegisterTypes.E_DataType.UNSIGNED16, False, 1)
 
         IncrementPerStep = Options.GetItem("IncrementsPerStep", "1").GetInteger(0)
 
@@ -73,7 +73,7 @@ Public Class DialogRegisterPosGear
             ' * 4 * 3 / 2 = 6000 increments.
             dist = CDbl(Steps * IncrementPerStep) * Mul / Div
 
-            If System.Double.IsNaN(dist) Or System.Double.IsInfinity(dist) Then
+            If System.Double.IsNaN(dist) OrElse System.Double.IsInfinity(dist) OrElse Math.Round(dist) > Int32.MaxValue OrElse Math.Round(dist) < Int32.MinValue Then
                 LB_DistanceSiUnitsValue.Text = "overflow"
             Else
                 LB_DistanceSiUnitsValue.Text = dic.Types.IncrementsToStringWithUnit(CInt(dist), C_RegisterTypes.E_DataType.POSITION, False, 1, "")

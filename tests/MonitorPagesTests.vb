@@ -50,11 +50,19 @@ Public Class MonitorPagesTests
             S.WaitFor(Function() S.Drive.ValueByName("Control") = &H83)
             Edit(Of DialogRegisterValueJob)(Page, "Operation mode", Sub(D) D.TB_Pattern.Text = "Current control")
             S.WaitFor(Function() S.Drive.ValueByName("OperationMode") = 5)
+            Dim Distance As String = ""
             Edit(Of DialogRegisterPosGear)(Page, "Gear factor", Sub(D)
+                                                                    ' Steps, quadrature and multiplier give more increments than 32 bits hold.
+                                                                    D.LB_DistanceIncrementsValue.Text = "60000"
+                                                                    D.RB_QuadratureCounter.Checked = True
+                                                                    D.TB_Div.Text = "1"
+                                                                    D.TB_Mul.Text = "30000"
+                                                                    Distance = D.LB_DistanceSiUnitsValue.Text
                                                                     D.TB_Mul.Text = "3"
                                                                     D.TB_Div.Text = "2"
                                                                 End Sub)
             S.WaitFor(Function() S.Drive.ValueByName("GearFactor") = &H30002)
+            Assert.Equal("overflow", Distance)
             Edit(Of DialogRegisterPassword)(Page, "Password", Sub(D) D.TB_Data.Text = "1A2B")
             S.WaitFor(Function() S.Drive.ValueByName("Password") = &H1A2B)
 
