@@ -130,7 +130,7 @@ Public Class DialogRegisterValueJob
                 candidateString = row.Cells(0).Value.ToString.ToLower()
 
                 If (candidateString.Contains(patternString)) Then
-                    row.Cells(2).Value = value.ToString("00")
+                    row.Cells(2).Value = value.ToString("000")
                     value -= 1
                 Else
                     row.Cells(2).Value = "00"
@@ -144,7 +144,7 @@ Public Class DialogRegisterValueJob
                 candidateString = row.Cells(1).Value.ToString.ToLower()
 
                 If (candidateString.Contains(patternString)) Then
-                    row.Cells(2).Value = value.ToString("00")
+                    row.Cells(2).Value = value.ToString("000")
                     value -= 1
                 Else
                     row.Cells(2).Value = "00"
@@ -153,8 +153,10 @@ Public Class DialogRegisterValueJob
         End Try
 
         DGV_List.Sort(DGV_List.Columns(2), System.ComponentModel.ListSortDirection.Descending)
-        DGV_List.FirstDisplayedScrollingRowIndex = 0
-        DGV_List.Rows(0).Selected = True
+        If (DGV_List.Rows.Count > 0) Then
+            DGV_List.FirstDisplayedScrollingRowIndex = 0
+            DGV_List.Rows(0).Selected = True
+        End If
 
     End Sub
 
