@@ -111,6 +111,7 @@ Public Class DialogRegisterValueNumber
     End Sub
 
     Private Sub RB_SliderPositive_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_SliderPositive.CheckedChanged
+        If Not RB_SliderPositive.Checked Then Exit Sub
         BN_ChangeSign.Enabled = False
         TB_Data.Enabled = False
         TBR_Data.Enabled = True
@@ -123,6 +124,7 @@ Public Class DialogRegisterValueNumber
     End Sub
 
     Private Sub RB_SliderNegative_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_SliderNegative.CheckedChanged
+        If Not RB_SliderNegative.Checked Then Exit Sub
         BN_ChangeSign.Enabled = False
         TB_Data.Enabled = False
         TBR_Data.Enabled = True
