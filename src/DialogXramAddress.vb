@@ -1,12 +1,14 @@
 Public Class DialogXramAddress
 
     Private RegisterSelected As C_DescriptionBase
+    Private RegisterKept As C_DescriptionBase
 
     ''' <summary>
     ''' RegisterPrevious must not be Nothing. After Cancel, SelectionGet still returns it.
     ''' </summary>
     Public Overloads Function ShowDialog(ByVal RegisterPrevious As C_DescriptionBase, ByVal Owner As System.Windows.Forms.IWin32Window) As System.Windows.Forms.DialogResult
         RegisterSelected = RegisterPrevious
+        RegisterKept = RegisterPrevious
         TB_Data.Text = RegisterSelected.GetName
         LB_Unit.Text = String.Empty
         Return MyBase.ShowDialog(Owner)
@@ -22,7 +24,8 @@ Public Class DialogXramAddress
     End Sub
 
     Private Sub BN_Abort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BN_Cancel.Click
-        'do nothing
+        'restore the register passed in
+        RegisterSelected = RegisterKept
     End Sub
 
     ''' <summary>
