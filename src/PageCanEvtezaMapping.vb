@@ -275,7 +275,7 @@ Public Class PageCanEvtezaMapping
                     UpdateChooseByteItems(RegDataTab(I), I)
                     ' "Off" is always the last item, so its index equals the register's byte
                     ' count. For example, ByteDef 2 on a 16-bit register shows "Off".
-                    DDB_ChooseByte(I).SelectedIndex = ByteDef
+                    DDB_ChooseByte(I).SelectedIndex = Math.Min(ByteDef, DDB_ChooseByte(I).Items.Count - 1)
                     If (CStr(DDB_ChooseByte(I).SelectedItem) = "Off") Then
                         DDB_ChooseByte(I).Enabled = False
                     Else
