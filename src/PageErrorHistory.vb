@@ -150,6 +150,7 @@ Public Class PageErrorHistory
     ''' stopped.
     ''' </summary>
     Private Sub StartResume()
+        If RowIndexAction >= DGV_History.Rows.Count Then Return
         ActionStep = E_ActionStep.ReadRequest
         TSMI_Read.Enabled = False
         TSMI_Stop.Enabled = True
@@ -246,7 +247,10 @@ Public Class PageErrorHistory
 
     'copy record values to clipboard as text
     Private Sub TSMI_Copy_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TSMI_Copy.Click
-        Clipboard.SetDataObject(DGV_History.GetClipboardContent())
+        Dim Content As DataObject = DGV_History.GetClipboardContent()
+        If Content IsNot Nothing Then
+            Clipboard.SetDataObject(Content)
+        End If
     End Sub
 
 End Class

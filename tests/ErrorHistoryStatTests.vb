@@ -38,6 +38,9 @@ Public Class ErrorHistoryStatTests
             S.WaitFor(Function() Page.TSMI_Read.Enabled, 20000)
             Assert.Equal("kept", Hour0.Value)
             Assert.Equal("0", Page.DGV_History.Rows(32).Cells(Page.DGVC_Hour.Index).Value)
+            ' After a complete read Resume has no row left to read.
+            Page.TSMI_Resume.PerformClick()
+            Assert.True(Page.TSMI_Read.Enabled)
 
             ' Read starts at row 0 again.
             Page.TSMI_Read.PerformClick()
