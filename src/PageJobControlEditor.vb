@@ -535,9 +535,11 @@ Public Class PageJobControlEditor
     Private Sub CheckTraceMode(ByVal IsDataValid As Boolean)
         If IsDataValid And CB_Trace.Checked Then
             ' Follows the running job: the shown job is the one in StepDisplay, and it is remapped
-            ' on each update.
+            ' on each update while it lies within 0 to 127.
             JobNumber = Var.StepDisplay
-            PageActive()
+            If JobNumber >= 0 And JobNumber <= 127 Then
+                PageActive()
+            End If
             ChangeAccess(False)
             CB_Trace.ForeColor = System.Drawing.Color.Red
         Else
@@ -570,7 +572,7 @@ Public Class PageJobControlEditor
 
     Private Sub RTTB_DataInput_JustEdited(ByVal sender As Object, ByVal Text As String) Handles RTTB_DataInput16.EditingAccept
         If IsAllowedToChangeByUser() = True Then
-            If Dic.Types.StringToIncrements(RTTB_DataInput16.Text, C_RegisterTypes.E_DataType.SIGNED16, JobActual.DataInput, 1.0) Then
+            If Dic.Types.StringToIncrements(RTTB_DataInput16.Text, C_RegisterTypes.E_DataType.UNSIGNED16, JobActual.DataInput, 1.0) Then
                 WriteSentence()
             End If
         End If
