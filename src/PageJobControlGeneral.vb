@@ -162,6 +162,7 @@ Public Class PageJobControlGeneral
             RB_GPIN.Checked = False
             RB_Deactivate.Checked = False
             RB_Busmaster.Checked = False
+            RB_ControlbySetupSoftware.Checked = False
         End If
 
 
