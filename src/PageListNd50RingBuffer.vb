@@ -118,6 +118,7 @@ Public Class PageListNd50RingBuffer
             form.PreSelect(Var.ParamControl)
             Dim res As DialogResult = form.ShowDialogInsideWindow
             map.setData(C_NbMap.E_MI.PAGE_RT, CInt(E_MT.ParamControl), form.SelectionGet)
+            form.Dispose()
         End If
     End Sub
 
