@@ -56,8 +56,8 @@ Public Class PageMonitorEditableV3
     End Sub
 
     ''' <summary>
-    ''' Option keys are the row index as text ("0" to "11") plus "Comment". A missing entry yields
-    ''' TextToDisplayDefault, which then serves as both display text and register name.
+    ''' Option keys are the row index as text ("0" to "11") plus "Comment". A missing or empty entry
+    ''' yields an unused row that shows TextToDisplayDefault.
     ''' </summary>
     Protected Sub LoadRegister()
         Dim OptionName As String
@@ -70,12 +70,17 @@ Public Class PageMonitorEditableV3
         For Each Row As RowData_t In RowTab
             OptionName = Row.Index.ToString
             Name = Options.GetItem(OptionName, TextToDisplayDefault).GetText("")
-            ' Each row gets a fresh description of class DataFromDevice, including rows still
-            ' showing the default text.
+            ' Each row gets a fresh description; rows without a register name are unused.
             Row.RowDesc = New C_PageRegisterRow
-            Row.RowDesc.ClassOfContents = C_PageRegisterRow.E_ItemClass.DataFromDevice
-            Row.RowDesc.TextToDisplay = Name
-            Row.RowDesc.NameOfRegister = Name
+            If String.IsNullOrEmpty(Name) OrElse Name = TextToDisplayDefault Then
+                Row.RowDesc.ClassOfContents = C_PageRegisterRow.E_ItemClass.Unused
+                Row.RowDesc.TextToDisplay = TextToDisplayDefault
+                Row.RowDesc.NameOfRegister = String.Empty
+            Else
+                Row.RowDesc.ClassOfContents = C_PageRegisterRow.E_ItemClass.DataFromDevice
+                Row.RowDesc.TextToDisplay = Name
+                Row.RowDesc.NameOfRegister = Name
+            End If
         Next
     End Sub
 
