@@ -102,8 +102,9 @@ Public Class PageMonitorXramV3
             Row.RowDesc.NameOfRegister = RegDsc.GetName
             ' Picking an address on any row shifts the whole block so that this row lands on it.
             ' For example, picking 200 on row 3 gives a first address of 197, so the rows cover
-            ' 197 to 212. An address below the row index gives a negative start.
+            ' 197 to 212. An address below the row index starts the block at 0 instead.
             FirstAddress = RegDsc.GetAddress - Row.Index
+            If FirstAddress < 0 Then FirstAddress = 0
             XramAddressFirst = FirstAddress
             ' Every row is rebuilt and stored, not only the edited one.
             For Each Row In RowTab
@@ -111,6 +112,7 @@ Public Class PageMonitorXramV3
                 StoreRegister(Row)
             Next
         End If
+        Dialog.Dispose()
     End Sub
 
 #End Region
