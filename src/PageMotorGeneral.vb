@@ -608,9 +608,10 @@ Public Class PageMotorGeneral
 
         If IsPageActive Then
             'convert string into incerements
-            Dic.Types.StringToIncrements(RTTB_McAngleOffset.Text, C_RegisterTypes.E_DataType.MCPHASE, McAngleOffset, 1)
-            'Write new value into page RAM
-            Map.setData(C_NbMap.E_MI.PAGE_RT, E_MT.SI_McAngleOffset, McAngleOffset)
+            If Dic.Types.StringToIncrements(RTTB_McAngleOffset.Text, C_RegisterTypes.E_DataType.MCPHASE, McAngleOffset, 1) Then
+                'Write new value into page RAM
+                Map.setData(C_NbMap.E_MI.PAGE_RT, E_MT.SI_McAngleOffset, McAngleOffset)
+            End If
         End If
     End Sub
 
