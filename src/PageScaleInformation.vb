@@ -108,7 +108,7 @@ Public Class PageScaleInformation
 
                 ElseIf (Feedback.IsLinear) Then
                     ' Lanrivel
-                    Label_PositionScale.Text = Feedback.GetIncrementPerMeter.ToString("f9") & " " & Dic.SiUnitBySplittedCode(1, 4).GetUnitText & "/" & MySpeedUnit.GetUnitText
+                    Label_PositionScale.Text = (Feedback.GetIncrementPerMeter / 1000.0).ToString("f9") & " " & Dic.SiUnitBySplittedCode(1, 4).GetUnitText & "/" & MySpeedUnit.GetUnitText
 
                     ' This reduces to GetIncrementPerMeter * 9.765625 / ScFactor. Example: 1000000
                     ' increments per metre with ScFactor 1 gives 9765625.
