@@ -102,7 +102,7 @@ Partial Public Class PageStat
         For step5 = 0 To 19
             gridpoint0.X = Origin.X
             gridpoint0.Y = Origin.Y - CInt(step5 * ScaleY5Percent)
-            gridpoint1.X = Origin.X + CInt(20 * ScaleX10Percent)
+            gridpoint1.X = Origin.X + CInt(10 * ScaleX10Percent)
             gridpoint1.Y = Origin.Y - CInt(step5 * ScaleY5Percent)
             DrawGrafic.DrawLine(GridPen, gridpoint0, gridpoint1)
         Next
