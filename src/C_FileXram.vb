@@ -121,6 +121,10 @@ Public Class C_FileXram
             FileStream.Close()
 
         Catch ex As Exception
+            Try
+                FileStream.Close()
+            Catch
+            End Try
             Explorer.ShowMessage(C_DeviceExplorerDeviceBase.E_MessageMark.ErrorMark, dic.GetMsg(C_DictionaryBase.E_Msg.WritingFileFailed))
         End Try
         Return True
