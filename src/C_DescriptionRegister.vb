@@ -5,7 +5,7 @@ Public Class C_DescFieldPartedEnumeration
     Inherits C_DescFieldEnumeration
 
     ''' <summary>
-    ''' Two hex values: group bits first, then constant value bits.
+    ''' Two hex values: constant value bits first, then group bits.
     ''' </summary>
     Public Sub New(ByVal NewName As String, ByVal NewFields As C_CsvFields)
         MyBase.New(NewName)
