@@ -141,7 +141,7 @@ Public Class C_FileND4
         ' 1 is 8192 and slot 1024 is 9215.
         ReDim RegParamJob(0 + 8 * 128)
         For i = 1 To RegParamJob.Length - 1
-            RegParamJob(i).Description = New C_DescriptionXram(8192 + i - 1, Nothing)
+            RegParamJob(i).Description = New C_DescriptionXram(C_JobData.XRAM_START_SENTENCE + i - 1, Nothing)
             RegParamJob(i).Value = 0
         Next i
     End Sub
@@ -506,7 +506,7 @@ Public Class C_FileND4
         ReDim Preserve RegParamJob(size + 7)
 
         For bx = 0 To 7
-            ix = 8192 + 8 * iParamData + bx
+            ix = C_JobData.XRAM_START_SENTENCE + 8 * iParamData + bx
             RegParamJob(size + bx).Description = New C_DescriptionXram(ix, Nothing)
         Next bx
 

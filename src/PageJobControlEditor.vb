@@ -184,7 +184,7 @@ Public Class PageJobControlEditor
 
         ' # open the right job number
         ' ---------------------------
-        Dim Addresses As Integer = 8192 + JobNumber * 8
+        Dim Addresses As Integer = C_JobData.XRAM_START_SENTENCE + JobNumber * 8
         ' Each job occupies eight consecutive XWORD addresses from 8192, so job 5 maps addresses
         ' 8232 to 8239 onto sub-indices 1 to 8.
         For m_index = 0 To 7
@@ -394,9 +394,9 @@ Public Class PageJobControlEditor
                 ' A negative number comes only from StepDisplay while tracing.
                 LB_JobNo.Text = "read GPIn"
                 PB_JobNo.Value = 0
-            ElseIf JobNumber > 127 Then
+            ElseIf JobNumber > C_JobData.JOB_END_Index Then
                 LB_JobNo.Text = "overflow"
-                PB_JobNo.Value = 127
+                PB_JobNo.Value = C_JobData.JOB_END_Index
             Else
                 LB_JobNo.Text = Dic.Types.IncrementsToString(JobNumber, C_RegisterTypes.E_DataType.UNSIGNED8, False, 1.0)
                 PB_JobNo.Value = JobNumber
@@ -479,10 +479,10 @@ Public Class PageJobControlEditor
     Private Sub ChangeJobNumber(ByVal Number As Integer)
         If CB_Trace.Checked = False And IsPageActive = True Then
             Number = JobNumber + Number
-            If Number <= 0 Then
-                JobNumber = 0
-            ElseIf Number >= 127 Then
-                JobNumber = 127
+            If Number <= C_JobData.JOB_START_Index Then
+                JobNumber = C_JobData.JOB_START_Index
+            ElseIf Number >= C_JobData.JOB_END_Index Then
+                JobNumber = C_JobData.JOB_END_Index
             Else
                 JobNumber = Number
             End If
@@ -537,7 +537,7 @@ Public Class PageJobControlEditor
             ' Follows the running job: the shown job is the one in StepDisplay, and it is remapped
             ' on each update while it lies within 0 to 127.
             JobNumber = Var.StepDisplay
-            If JobNumber >= 0 And JobNumber <= 127 Then
+            If JobNumber >= C_JobData.JOB_START_Index And JobNumber <= C_JobData.JOB_END_Index Then
                 PageActive()
             End If
             ChangeAccess(False)
