@@ -96,6 +96,7 @@ Public Class DialogRegisterValueFields
 
                 DGV_List.Rows.Add()
                 DGV_List.Rows(0).Cells(0).Value = False
+                DGV_List.Rows(0).Cells(0).ReadOnly = True
                 DGV_List.Rows(0).Cells(1).Value = "-"
                 DGV_List.Rows(0).Cells(1).ReadOnly = True
                 DGV_List.Rows(0).Cells(2).Value = "-"
@@ -232,8 +233,9 @@ Public Class DialogRegisterValueFields
     Private Sub DGV_List_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_List.CellContentClick
 
         ' The radio clearing must run before ValueChanged, or the value would still include the
-        ' other options of the group.
-        If (AllowEdit And (e.ColumnIndex = 0)) Then
+        ' other options of the group. A locked tick box changes nothing, so its click rebuilds
+        ' nothing: the placeholder row of a register without fields would rebuild the value as 0.
+        If (AllowEdit And (e.ColumnIndex = 0)) AndAlso (e.RowIndex >= 0) AndAlso Not DGV_List.Rows(e.RowIndex).Cells(0).ReadOnly Then
             ' Mono raises this before it commits the tick and raises no dirty state change for
             ' it, so the tick is committed here first.
             DGV_List.CommitEdit(DataGridViewDataErrorContexts.Commit)

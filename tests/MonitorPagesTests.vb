@@ -191,6 +191,15 @@ Public Class MonitorPagesTests
             UserHand.Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 2))
             Assert.Equal("0000", D.TB_Value.Text)
         End Using
+        ' A register without fields gets one placeholder row; a click on its tick box keeps the value.
+        Using D As New DialogRegisterValueFields()
+            D.Configure(Dic, New C_DescriptionRegister(New C_CsvFields("301;VARUSR;INT16;RW;UNSIGNED;Plain", ";"), Dic))
+            D.Show()
+            D.PreSelect(5)
+            D.DGV_List.CurrentCell = D.DGV_List.Rows(0).Cells(0)
+            UserHand.Raise(D.DGV_List, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
+            Assert.Equal(5, D.SelectionGet())
+        End Using
     End Sub
 
 End Class
