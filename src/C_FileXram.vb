@@ -61,7 +61,7 @@ Public Class C_FileXram
         Try
             FileStream.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
-            ix = 1
+            ix = 0
             While FileStream.Peek > -1
                 ReadBuffer = FileStream.ReadLine()
                 If ReadBuffer.Length = 0 Then Continue While ' empty line
@@ -70,7 +70,8 @@ Public Class C_FileXram
                     Continue While
                 End If
                 items = New C_CsvFields(ReadBuffer, ";")
-                ' A single-column line takes the slot after the one last written.
+                ' A single-column line takes the slot after the one last written, slot 1 (address
+                ' 0) when none was.
                 If items.Items = 1 Then ' 1 column - address is generated automaticly
                     ix += 1
                     value = Integer.Parse(items.Field(0))

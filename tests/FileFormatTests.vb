@@ -121,14 +121,15 @@ Public Class FileFormatTests
         Dim Dic As New C_DictionaryApp()
         Dim Explorer As New C_DeviceExplorerApp()
         Dim File As New C_FileXram(Dic, Explorer)
-        File.Read(TempFile("#note" & vbCrLf & vbCrLf & "10;-5" & vbCrLf & "7" & vbCrLf & "8" & vbCrLf), True)
+        File.Read(TempFile("#note" & vbCrLf & vbCrLf & "3" & vbCrLf & "10;-5" & vbCrLf & "7" & vbCrLf & "8" & vbCrLf), True)
 
         Assert.Equal(4097, File.RegPageBuffer.Length)
-        ' Slot = address + 1.
+        ' Slot = address + 1; a first line without address is address 0.
+        Assert.Equal(3, File.RegPageBuffer(1).Value)
         Assert.Equal(-5, File.RegPageBuffer(11).Value)
         Assert.Equal(7, File.RegPageBuffer(12).Value)
         Assert.Equal(8, File.RegPageBuffer(13).Value)
-        Assert.Equal(20, File.RegPageBuffer.Sum(Function(R) Math.Abs(R.Value)))
+        Assert.Equal(23, File.RegPageBuffer.Sum(Function(R) Math.Abs(R.Value)))
         Assert.Equal("", Explorer.TB_Message.Text)
     End Sub
 
