@@ -399,7 +399,8 @@ Public MustInherit Class C_DialogFilePageBase
     Protected Sub BN_Cancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BN_Cancel.Click
         ' Cancel doubles as Close when no action is running.
         If ActionStep = E_ActionStep.Idle Then
-            'Close if nothing to cancel
+            'Close if nothing to cancel, and stop the timer as the acknowledge does
+            RemoveHandler timer.Tick, AddressOf MainTimerTick
             Close()
         Else
             'Stop progress

@@ -98,6 +98,16 @@ Public Class FileDialogTests
             Assert.Equal(77, S.Drive.XramValue(5))
             Assert.Equal(11, S.Drive.XramValue(0))
             Assert.Equal(&HFFFF, S.Drive.XramValue(4095))
+
+            ' Cancel with nothing running closes the dialog, and the program's timer no longer steps it.
+            Dim Idle As New DialogFileXramLoad(S.Form.Dic, S.Form.Map, S.Form.TimerCycle, S.Form.Explorer, FileName)
+            S.WaitFor(Function() Not Idle.PB_Success.Visible)
+            Part(Of Button)(Idle, "BN_Cancel").PerformClick()
+            Assert.DoesNotContain(Idle, S.Form.Explorer.Controls.Cast(Of Control)())
+            Dim Progress As ProgressBar = Part(Of ProgressBar)(Idle, "PB_Progress")
+            Progress.Value = Progress.Maximum
+            S.Pump(1500)
+            Assert.Equal(Progress.Maximum, Progress.Value)
         End Using
     End Sub
 
