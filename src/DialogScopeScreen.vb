@@ -1009,13 +1009,14 @@ Public Partial Class DialogScopeScreen
         SaveFileDialogSignal.Filter = "ASCII (*.CSV)|*.CSV"
         If SaveFileDialogSignal.ShowDialog(Me) = DialogResult.OK Then
             Try
-                ' The chosen file is replaced. Exceptions from opening or writing end here without
-                ' a message.
+                ' The chosen file is replaced. Exceptions from opening or writing end here with a
+                ' message.
                 TextWriter = New StreamWriter(SaveFileDialogSignal.FileName, False, dic.Encoding, FrequencyPoints)
                 Text = DataEncodingTime()
                 TextWriter.Write(Text)
                 TextWriter.Close()
             Catch ex As Exception
+                MessageBox.Show(dic.GetMsg(C_DictionaryBase.E_Msg.WritingFileFailed), dic.GetMsg(C_DictionaryBase.E_Msg.TitleSaveToFile), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
@@ -1025,8 +1026,13 @@ Public Partial Class DialogScopeScreen
 
         SaveBitmapDialog.Filter = "bitmap (*.bmp)|*.BMP"
         If SaveBitmapDialog.ShowDialog(Me) = DialogResult.OK Then
-            ' Saves the bitmap as last drawn, which in standby is the play symbol.
-            ScreenBitmap.Save(SaveBitmapDialog.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+            ' Saves the bitmap as last drawn, which in standby is the play symbol. A file that can't
+            ' be written gets the same message as the data.
+            Try
+                ScreenBitmap.Save(SaveBitmapDialog.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
+            Catch ex As Exception
+                MessageBox.Show(dic.GetMsg(C_DictionaryBase.E_Msg.WritingFileFailed), dic.GetMsg(C_DictionaryBase.E_Msg.TitleSaveToFile), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End If
     End Sub
 

@@ -46,6 +46,30 @@ Public Class ScopeTests
             ' The data export gives the time of sample 10 (steps of 0.1024 ms) in ms.
             Dim Export As String = GetType(DialogScopeScreen).GetMethod("DataEncodingTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(S.Form.Explorer.ScopeScreen, Nothing)
             Assert.StartsWith("10" & vbTab & "1.0" & vbTab, Export.Split({vbCrLf}, StringSplitOptions.None)(15))
+
+            ' A file that can't be written is named in the save dialog of the data and of the bitmap:
+            ' the user is told.
+            For Each Item As ToolStripMenuItem In {S.Form.Explorer.ScopeScreen.TSMI_SaveDataToFile, S.Form.Explorer.ScopeScreen.TSMI_SaveBitmapToFile}
+                Dim Told As String = Nothing
+                Dim Named As Boolean = False
+                Dim Watch As New Timer With {.Interval = 50}
+                AddHandler Watch.Tick, Sub()
+                                           For Each Dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Visible).ToArray()
+                                               If Dialog.Text = "Save As" AndAlso Not Named Then
+                                                   Named = True
+                                                   Dialog.Controls.OfType(Of ComboBox)().First(Function(C) C.Text = "").Text = "/proc/scope.CSV"
+                                                   Dialog.Controls.OfType(Of Button)().First(Function(B) B.Text = "Save").PerformClick()
+                                               ElseIf Dialog.Text = S.Form.Dic.GetMsg(C_DictionaryBase.E_Msg.TitleSaveToFile) Then
+                                                   Told = Dialog.Text
+                                                   Dialog.Close()
+                                               End If
+                                           Next
+                                       End Sub
+                Watch.Start()
+                Item.PerformClick()
+                Watch.Dispose()
+                Assert.NotNull(Told)
+            Next
         End Using
     End Sub
 
